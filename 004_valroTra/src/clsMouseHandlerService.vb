@@ -1,0 +1,7 @@
+''' <summary>
+''' This class declares no members, so it holds no state or behaviour.
+''' </summary>
+Public Class clsMouseHandlerService
+
+
+End Class

@@ -1,0 +1,53 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class frmValroTra_PropertyPage
+    Inherits System.Windows.Forms.Form
+
+    'Form overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmValroTra_PropertyPage))
+        Me.UcValroTra_PropertyPage1 = New valroTra.ucValroTra_PropertyPage()
+        Me.SuspendLayout()
+        '
+        'UcValroTra_PropertyPage1
+        '
+        Me.UcValroTra_PropertyPage1.Location = New System.Drawing.Point(0, 6)
+        Me.UcValroTra_PropertyPage1.Name = "UcValroTra_PropertyPage1"
+        Me.UcValroTra_PropertyPage1.Size = New System.Drawing.Size(500, 500)
+        Me.UcValroTra_PropertyPage1.TabIndex = 0
+        '
+        'frmValroTra_PropertyPage
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.ClientSize = New System.Drawing.Size(502, 508)
+        Me.Controls.Add(Me.UcValroTra_PropertyPage1)
+        Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedSingle
+        Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
+        Me.MaximizeBox = False
+        Me.MinimizeBox = False
+        Me.Name = "frmValroTra_PropertyPage"
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
+        Me.Text = "valroTra - Outlook AddIn Suite"
+        Me.ResumeLayout(False)
+
+    End Sub
+    Friend WithEvents UcValroTra_PropertyPage1 As valroTra.ucValroTra_PropertyPage
+End Class
