@@ -56,17 +56,9 @@ namespace System.Management
 
         IEnumerator IEnumerable.GetEnumerator() { return GetEnumerator(); }
 
-        public class ManagementObjectEnumerator : IEnumerator
+        public class ManagementObjectEnumerator : ListEnumerator<ManagementBaseObject>
         {
-            private readonly IList<ManagementObject> objects;
-            private int index = -1;
-
-            internal ManagementObjectEnumerator(IList<ManagementObject> objects) { this.objects = objects; }
-
-            public ManagementBaseObject Current { get { return objects[index]; } }
-            object IEnumerator.Current { get { return Current; } }
-            public bool MoveNext() { return ++index < objects.Count; }
-            public void Reset() { index = -1; }
+            internal ManagementObjectEnumerator(IList<ManagementObject> objects) : base(new List<ManagementBaseObject>(objects)) { }
         }
     }
 
@@ -80,18 +72,23 @@ namespace System.Management
 
         IEnumerator IEnumerable.GetEnumerator() { return GetEnumerator(); }
 
-        public class PropertyDataEnumerator : IEnumerator
+        public class PropertyDataEnumerator : ListEnumerator<PropertyData>
         {
-            private readonly IList<PropertyData> properties;
-            private int index = -1;
-
-            internal PropertyDataEnumerator(IList<PropertyData> properties) { this.properties = properties; }
-
-            public PropertyData Current { get { return properties[index]; } }
-            object IEnumerator.Current { get { return Current; } }
-            public bool MoveNext() { return ++index < properties.Count; }
-            public void Reset() { index = -1; }
+            internal PropertyDataEnumerator(IList<PropertyData> properties) : base(properties) { }
         }
+    }
+
+    public class ListEnumerator<T> : IEnumerator
+    {
+        private readonly IList<T> items;
+        private int index = -1;
+
+        internal ListEnumerator(IList<T> items) { this.items = items; }
+
+        public T Current { get { return items[index]; } }
+        object IEnumerator.Current { get { return Current; } }
+        public bool MoveNext() { return ++index < items.Count; }
+        public void Reset() { index = -1; }
     }
 
     public class PropertyData
