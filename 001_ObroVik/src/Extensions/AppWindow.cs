@@ -93,7 +93,7 @@ namespace ObroVik.Extensions
 
         internal void ResizeSplitter()
         {
-            OBDELIXSplitterForm mySplitter = owner.Splitter;
+            ObdelixSplitter mySplitter = owner.Splitter;
             if (mySplitter != null)
             {
                 WindowsAPI.WINDOWPOS ScreenPos = mySplitter.ScreenPos;

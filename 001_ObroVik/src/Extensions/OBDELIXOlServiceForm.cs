@@ -40,7 +40,7 @@ namespace ObroVik.Extensions
 		{
 			// Only the 2003 host's inspector windows are shifted, and Word document inspectors are
 			// left as they are.
-			if(fHostVersion == OBDELIXHostVersion.v2003 && IsInspector() && fItemType != ObdelixItemType.WordDocumentInspector)
+			if(fHostVersion == OBDELIXHostVersion.v2003 && IsInspector() && fItemType != (int)ObdelixItemType.WordDocumentInspector)
 			{
 				if (ObdelixLayout == OBDELIXWindowLayout.Client)
 				{

@@ -212,7 +212,7 @@ namespace ObroVik.XL
       Log.AddMessage("DoShowForm");
       // An item is shown only when it has a known position, a non-empty class name and is enabled;
       // otherwise the call returns quietly.
-      bool PropertiesIsSetToShowUpForm = ((Item.Position != OBDELIXExcelTaskPanePosition.excelTaskPanePositionUnknown)
+      bool PropertiesIsSetToShowUpForm = ((Item.Position != OBDELIXExcelTaskPanePosition.Unknown)
         && !(Item.TaskPaneClassName.Length == 0)
         && Item.Enabled);
 
