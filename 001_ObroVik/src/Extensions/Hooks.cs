@@ -263,15 +263,14 @@ namespace ObroVik.Extensions
 	/// A hidden window the docked forms post their notifications to (for example a click on the
 	/// close button of a region header); each message goes to the handler added for it.
 	/// </summary>
-	internal class ADXXReceiverWindow : NativeWindow, IDisposable
+	internal class ADXXReceiverWindow : Control
 	{
 		private readonly ArrayList customMessages = new ArrayList();
 
-		internal ADXXReceiverWindow(string caption)
+		internal ADXXReceiverWindow(string caption) : base(caption)
 		{
-			CreateParams cp = new CreateParams();
-			cp.Caption = caption;
-			CreateHandle(cp);
+			Visible = false;
+			CreateHandle();
 		}
 
 		internal void AddReceiverCustomMessage(ReceiverCustomMessage message)
@@ -299,10 +298,11 @@ namespace ObroVik.Extensions
 			base.WndProc(ref m);
 		}
 
-		public void Dispose()
+		protected override void Dispose(bool disposing)
 		{
-			customMessages.Clear();
-			DestroyHandle();
+			if (disposing)
+				customMessages.Clear();
+			base.Dispose(disposing);
 		}
 	}
 
