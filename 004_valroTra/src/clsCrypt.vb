@@ -11,11 +11,11 @@ Friend Class clsCrypt
 #Region " Declarations "
 
     'Constants
-    Private Const _passPhrase As String = "PASSPHRASE_PLACEHOLDER"      ' can be any string
-    Private Const _saltValue As String = "valroTra - Outlook AddIn Suite"           ' can be any string
-    Private Const _passwordIterations As Integer = 2                ' can be any number
-    Private Const _initVector As String = "IV_PLACEHOLDER16"       ' must be 16 bytes
-    Private Const _keySize As Integer = 256                         ' can be 192 or 128
+    Friend Const _passPhrase As String = "PASSPHRASE_PLACEHOLDER"      ' can be any string
+    Friend Const _saltValue As String = "valroTra - Outlook AddIn Suite"           ' can be any string
+    Friend Const _passwordIterations As Integer = 2                ' can be any number
+    Friend Const _initVector As String = "IV_PLACEHOLDER16"       ' must be 16 bytes
+    Friend Const _keySize As Integer = 256                         ' can be 192 or 128
 
 #End Region
 

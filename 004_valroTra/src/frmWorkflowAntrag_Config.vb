@@ -104,7 +104,7 @@ Public Class frmWorkflowAntrag_Config
             chkChangeAppointmentStateToBusy.Enabled = True
             chkRemoveAppointmentFromPrivateCalendar.Enabled = True
             chkChangeAppointmentStateToBusy.Checked = ChangeAppointmentStateToBusy()
-            chkRemoveAppointmentFromPrivateCalendar.Checked = RemoveAppointmentFromPrivateCalendar()
+            chkRemoveAppointmentFromPrivateCalendar.Checked = modSettings.RemoveAppointmentFromPrivateCalendar()
         Else
             chkChangeAppointmentStateToBusy.Checked = False
             chkRemoveAppointmentFromPrivateCalendar.Checked = False
@@ -145,7 +145,7 @@ Public Class frmWorkflowAntrag_Config
         ' When the calendar option is off, the CheckedChanged handler has already cleared both
         ' dependent boxes, so they are saved as False.
         ChangeAppointmentStateToBusy = chkChangeAppointmentStateToBusy.Checked
-        RemoveAppointmentFromPrivateCalendar = chkRemoveAppointmentFromPrivateCalendar.Checked
+        modSettings.RemoveAppointmentFromPrivateCalendar = chkRemoveAppointmentFromPrivateCalendar.Checked
         MarkApplicationEMailAsImportant = chkMarkApplicationEmailAsImportant.Checked
         RememberAfterXDays = CInt(txtRememberAfterXDays.Text)
         KindsOfApplicationFile = txtKindsOfApplicationFile.Text

@@ -71,6 +71,15 @@ Friend Class ucAbsenceStatistic
         _parent = frm
     End Sub
 
+    ''' <summary>
+    ''' Called each time frmAbsenceMain shows this view. The view is filled by GeneralRefresh only on
+    ''' its first showing; configuration changed in the calendar view meanwhile reaches it when the
+    ''' next Refresh runs GeneralRefresh again, as on the first call.
+    ''' </summary>
+    Friend Sub SetFirstCall()
+        _isconfigurated = True
+    End Sub
+
     Private Sub lbxAccounts_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lbxAccounts.Click
         Dim objFileInfo As System.IO.FileInfo = Nothing
         Try
