@@ -3,6 +3,7 @@ using System;
 using System.Collections;
 using System.Collections.Generic;
 using System.Runtime.InteropServices;
+using System.Windows.Forms;
 using Microsoft.Office.Core;
 
 namespace Microsoft.Office.Interop.Outlook
@@ -44,6 +45,31 @@ namespace Microsoft.Office.Interop.Outlook
 
         /// <summary>A new item that Save files in the default folder of its kind (mail: Drafts).</summary>
         public object CreateItem(OlItemType ItemType) { return OutlookItem.Create(session, ItemType, null); }
+
+        /// <summary>Raised when the Options dialog opens: each add-in adds its page (a ProgId or a control) and its title.</summary>
+        public event ApplicationEvents_11_OptionsPagesAddEventHandler OptionsPagesAdd;
+
+        /// <summary>The pages the add-ins add for the Options dialog the host program is about to show.</summary>
+        internal PropertyPages CollectOptionsPages()
+        {
+            PropertyPages pages = new PropertyPages();
+            ApplicationEvents_11_OptionsPagesAddEventHandler h = OptionsPagesAdd;
+            if (h != null) h(pages);
+            return pages;
+        }
+    }
+
+    public delegate void ApplicationEvents_11_OptionsPagesAddEventHandler(PropertyPages Pages);
+
+    /// <summary>The add-ins' pages of the Options dialog, in the order added.</summary>
+    public class PropertyPages
+    {
+        internal readonly List<KeyValuePair<object, string>> List = new List<KeyValuePair<object, string>>();
+
+        public int Count { get { return List.Count; } }
+
+        /// <summary>Page is the ProgId of the page's control, or the control itself.</summary>
+        public void Add(object Page, string Title) { List.Add(new KeyValuePair<object, string>(Page, Title)); }
     }
 
     /// <summary>The MAPI session: the user's mailbox, the public folders and the mailboxes of others opened as shared.</summary>
@@ -164,6 +190,10 @@ namespace Microsoft.Office.Interop.Outlook
         public event ExplorerEvents_10_SelectionChangeEventHandler SelectionChange;
 
         public CommandBars CommandBars { get; private set; }
+
+        /// <summary>The host window's area that shows the current folder (its item list). A form docked into it as a child
+        /// covers the list: that is how an add-in shows a pane as the folder's view. Set by the host program.</summary>
+        public Control ViewArea { get; set; }
 
         /// <summary>Setting another folder raises BeforeFolderSwitch (which may cancel), empties the selection and raises FolderSwitch.</summary>
         public MAPIFolder CurrentFolder

@@ -1,0 +1,270 @@
+// Stand-in for Outlook's explorer window: folder list, the current folder's items in the view area, command bars or ribbon, Options dialog.
+using System;
+using System.Collections.Generic;
+using System.Drawing;
+using System.Linq;
+using System.Windows.Forms;
+using Microsoft.Office.Core;
+using Microsoft.VisualBasic;
+using Outlook = Microsoft.Office.Interop.Outlook;
+
+namespace OutlookHost
+{
+    /// <summary>
+    /// Shows the explorer of the host's Application. Choosing a folder or items sets the explorer's
+    /// CurrentFolder and selection (which raise its events); a folder switch made by code is shown
+    /// here too. The view area (Explorer.ViewArea) holds the item list; add-ins dock their panes over it.
+    /// With Outlook 14.0 and later the add-ins' ribbons are drawn (command bars on the Add-Ins tab),
+    /// before that the command bars as toolbars.
+    /// </summary>
+    public class ExplorerWindow : Form
+    {
+        private readonly AddinHost host;
+        private readonly Outlook.Explorer explorer;
+        private readonly Panel barsArea = new Panel { Dock = DockStyle.Top };
+        private readonly TreeView folders = new TreeView { Dock = DockStyle.Left, Width = 220, HideSelection = false };
+        private readonly ListView items = new ListView { Dock = DockStyle.Fill, View = View.Details, FullRowSelect = true, HideSelection = false };
+        private readonly Panel viewArea = new Panel { Dock = DockStyle.Fill, BackColor = Color.FromArgb(213, 228, 242) };
+        private Outlook.Items shownItems;
+        private bool rebuildPending;
+
+        public ExplorerWindow(AddinHost host)
+        {
+            this.host = host;
+            explorer = host.Application.ActiveExplorer();
+            Text = "Outlook";
+            ClientSize = new Size(1100, 700);
+
+            items.Columns.Add("Subject", 420);
+            items.Columns.Add("From", 200);
+            items.Columns.Add("Date", 160);
+            items.SelectedIndexChanged += ItemsSelected;
+            viewArea.Controls.Add(items);
+            explorer.ViewArea = viewArea;
+
+            folders.AfterSelect += FolderChosen;
+            MenuStrip menu = new MenuStrip();
+            ToolStripMenuItem tools = new ToolStripMenuItem("Tools");
+            tools.DropDownItems.Add("Options...", null, (s, e) => { using (Form d = CreateOptionsDialog()) d.ShowDialog(this); });
+            menu.Items.Add(tools);
+
+            Controls.Add(viewArea);
+            Controls.Add(new Splitter { Dock = DockStyle.Left });
+            Controls.Add(folders);
+            Controls.Add(barsArea);
+            Controls.Add(menu);
+            MainMenuStrip = menu;
+
+            explorer.FolderSwitch += ShowFolder;
+            explorer.CommandBars.OnUpdate += RequestRebuild;
+            host.Changed += RequestRebuild;
+            FillFolders();
+            ShowFolder();
+            Rebuild();
+        }
+
+        #region Folders and items
+        private void FillFolders()
+        {
+            folders.Nodes.Clear();
+            foreach (Outlook.MAPIFolder store in host.Application.Session.Folders)
+                folders.Nodes.Add(NodeOf(store));
+            folders.ExpandAll();
+        }
+
+        private TreeNode NodeOf(Outlook.MAPIFolder folder)
+        {
+            folder.Folders.FolderAdd -= FolderAdded;
+            folder.Folders.FolderAdd += FolderAdded;
+            TreeNode node = new TreeNode(folder.Name) { Tag = folder };
+            foreach (Outlook.MAPIFolder child in folder.Folders) node.Nodes.Add(NodeOf(child));
+            return node;
+        }
+
+        private void FolderAdded(Outlook.MAPIFolder folder)
+        {
+            FillFolders();
+            ShowFolder();
+        }
+
+        private IEnumerable<TreeNode> AllNodes(TreeNodeCollection nodes)
+        {
+            foreach (TreeNode n in nodes)
+            {
+                yield return n;
+                foreach (TreeNode c in AllNodes(n.Nodes)) yield return c;
+            }
+        }
+
+        private void FolderChosen(object sender, TreeViewEventArgs e)
+        {
+            explorer.CurrentFolder = (Outlook.MAPIFolder)e.Node.Tag;
+            if (explorer.CurrentFolder != e.Node.Tag) ShowFolder();
+        }
+
+        /// <summary>Shows the explorer's current folder: selects its node and lists its items.</summary>
+        private void ShowFolder()
+        {
+            Outlook.MAPIFolder folder = explorer.CurrentFolder;
+            folders.SelectedNode = AllNodes(folders.Nodes).FirstOrDefault(n => n.Tag == folder);
+            Text = folder.Name + " - Outlook " + host.Application.Version;
+            if (shownItems != null)
+            {
+                shownItems.ItemAdd -= ItemsChanged;
+                shownItems.ItemChange -= ItemsChanged;
+                shownItems.ItemRemove -= FillItems;
+            }
+            shownItems = folder.Items;
+            shownItems.ItemAdd += ItemsChanged;
+            shownItems.ItemChange += ItemsChanged;
+            shownItems.ItemRemove += FillItems;
+            FillItems();
+        }
+
+        private void ItemsChanged(object item) { FillItems(); }
+
+        private void FillItems()
+        {
+            items.BeginUpdate();
+            items.Items.Clear();
+            foreach (Outlook.OutlookItem item in shownItems)
+            {
+                Outlook.MailItem mail = item as Outlook.MailItem;
+                Outlook.AppointmentItem appointment = item as Outlook.AppointmentItem;
+                string date = mail != null ? mail.ReceivedTime.ToString("g") : appointment != null ? appointment.Start.ToString("g") : "";
+                items.Items.Add(new ListViewItem(new[] { item.Subject ?? "", mail != null ? mail.SenderName ?? "" : "", date }) { Tag = item });
+            }
+            items.EndUpdate();
+        }
+
+        private void ItemsSelected(object sender, EventArgs e)
+        {
+            explorer.ClearSelection();
+            foreach (ListViewItem item in items.SelectedItems)
+                explorer.AddToSelection(item.Tag);
+        }
+        #endregion
+
+        #region Command bars and ribbon
+        /// <summary>Redraws once the host is done with the add-ins, and later (from the message loop) once the window exists, so a
+        /// click's own button is not disposed under it.</summary>
+        private void RequestRebuild()
+        {
+            if (host.Busy) return;
+            if (!IsHandleCreated)
+            {
+                Rebuild();
+                return;
+            }
+            if (rebuildPending) return;
+            rebuildPending = true;
+            BeginInvoke(new Action(Rebuild));
+        }
+
+        private void Rebuild()
+        {
+            rebuildPending = false;
+            barsArea.SuspendLayout();
+            TabControl old = barsArea.Controls.OfType<TabControl>().FirstOrDefault();
+            string selected = old != null && old.SelectedTab != null ? old.SelectedTab.Name : null;
+            foreach (Control c in barsArea.Controls.Cast<Control>().ToArray()) c.Dispose();
+            List<ToolStrip> bars = explorer.CommandBars.Cast<CommandBar>().Where(b => b.Visible).Select(ToolStripOf).ToList();
+            if (host.HasRibbon)
+            {
+                TabControl ribbon = new TabControl { Dock = DockStyle.Fill };
+                ribbon.TabPages.Add(NewRibbonTab("TabMail", "Home"));
+                foreach (RibbonView view in host.Ribbons) view.Render(ribbon, explorer);
+                if (bars.Count > 0)
+                {
+                    TabPage addins = NewRibbonTab("TabAddIns", "Add-Ins");
+                    foreach (ToolStrip bar in bars) addins.Controls[0].Controls.Add(bar);
+                    ribbon.TabPages.Add(addins);
+                }
+                ribbon.SelectedTab = ribbon.TabPages.Cast<TabPage>().FirstOrDefault(p => p.Name == selected) ?? ribbon.SelectedTab;
+                barsArea.Controls.Add(ribbon);
+                barsArea.Height = 128;
+            }
+            else
+            {
+                bars.Reverse();
+                foreach (ToolStrip bar in bars) barsArea.Controls.Add(bar);
+                barsArea.Height = bars.Sum(b => b.Height);
+            }
+            barsArea.ResumeLayout();
+        }
+
+        /// <summary>A ribbon tab whose groups flow from left to right.</summary>
+        internal static TabPage NewRibbonTab(string id, string label)
+        {
+            TabPage page = new TabPage(label) { Name = id };
+            page.Controls.Add(new FlowLayoutPanel { Dock = DockStyle.Fill, WrapContents = false });
+            return page;
+        }
+
+        /// <summary>A command bar as a toolbar: its visible buttons with caption, tooltip and picture (the mask's white pixels clear).</summary>
+        private static ToolStrip ToolStripOf(CommandBar bar)
+        {
+            ToolStrip strip = new ToolStrip { Name = bar.Name, Dock = DockStyle.Top };
+            foreach (CommandBarControl control in bar.Controls)
+            {
+                CommandBarButton button = control as CommandBarButton;
+                if (button == null || !button.Visible) continue;
+                Image image = Masked(button.Picture, button.Mask);
+                ToolStripButton item = new ToolStripButton(button.Caption, image) { Name = button.Tag, ToolTipText = button.TooltipText };
+                bool icon = image != null && button.Style != MsoButtonStyle.msoButtonCaption;
+                bool caption = image == null || button.Style == MsoButtonStyle.msoButtonCaption || button.Style == MsoButtonStyle.msoButtonIconAndCaption;
+                item.DisplayStyle = icon && caption ? ToolStripItemDisplayStyle.ImageAndText : icon ? ToolStripItemDisplayStyle.Image : ToolStripItemDisplayStyle.Text;
+                item.Click += (s, e) => button.Execute();
+                strip.Items.Add(item);
+            }
+            return strip;
+        }
+
+        private static Image Masked(Image picture, Image mask)
+        {
+            if (picture == null) return null;
+            Bitmap image = new Bitmap(picture);
+            if (mask == null) return image;
+            Bitmap m = new Bitmap(mask, image.Size);
+            for (int y = 0; y < image.Height; y++)
+                for (int x = 0; x < image.Width; x++)
+                    if (m.GetPixel(x, y).GetBrightness() > 0.5f) image.SetPixel(x, y, Color.Transparent);
+            return image;
+        }
+        #endregion
+
+        /// <summary>The Options dialog: a tab for each page the add-ins add (a ProgId is created with CreateObject), titled as they say.</summary>
+        public Form CreateOptionsDialog()
+        {
+            Form dialog = new Form { Text = "Options", ClientSize = new Size(560, 460), StartPosition = FormStartPosition.CenterParent, MinimizeBox = false, MaximizeBox = false };
+            TabControl pages = new TabControl { Dock = DockStyle.Fill };
+            foreach (KeyValuePair<object, string> page in host.Application.CollectOptionsPages().List)
+            {
+                Control control = page.Key as Control ?? (Control)Interaction.CreateObject((string)page.Key);
+                control.Dock = DockStyle.Fill;
+                TabPage tab = new TabPage(page.Value);
+                tab.Controls.Add(control);
+                pages.TabPages.Add(tab);
+            }
+            Button ok = new Button { Text = "OK", DialogResult = DialogResult.OK };
+            FlowLayoutPanel buttons = new FlowLayoutPanel { Dock = DockStyle.Bottom, Height = 36, FlowDirection = FlowDirection.RightToLeft };
+            buttons.Controls.Add(ok);
+            dialog.Controls.Add(pages);
+            dialog.Controls.Add(buttons);
+            dialog.AcceptButton = ok;
+            return dialog;
+        }
+
+        protected override void Dispose(bool disposing)
+        {
+            if (disposing)
+            {
+                explorer.FolderSwitch -= ShowFolder;
+                explorer.CommandBars.OnUpdate -= RequestRebuild;
+                host.Changed -= RequestRebuild;
+                if (explorer.ViewArea == viewArea) explorer.ViewArea = null;
+            }
+            base.Dispose(disposing);
+        }
+    }
+}
