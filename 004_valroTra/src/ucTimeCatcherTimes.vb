@@ -357,16 +357,17 @@ Public Class ucTimeCatcherTimes
 
             If grdTimes.DataSource IsNot Nothing Then
                 ' Columns 0 to 2 are hidden but must remain, since they hold the ID and the raw
-                ' dates used by copy, delete and the display column.
+                ' dates used by copy, delete and the display column. Mono throws for a width below
+                ' MinimumWidth, so they are set to that.
                 grdTimes.Columns(0).Visible = False
                 grdTimes.Columns(0).HeaderText = "ID"
-                grdTimes.Columns(0).Width = 0
+                grdTimes.Columns(0).Width = grdTimes.Columns(0).MinimumWidth
                 grdTimes.Columns(1).Visible = False
                 grdTimes.Columns(1).HeaderText = "StartDate"
-                grdTimes.Columns(1).Width = 0
+                grdTimes.Columns(1).Width = grdTimes.Columns(1).MinimumWidth
                 grdTimes.Columns(2).Visible = False
                 grdTimes.Columns(2).HeaderText = "EndDate"
-                grdTimes.Columns(2).Width = 0
+                grdTimes.Columns(2).Width = grdTimes.Columns(2).MinimumWidth
 
                 grdTimes.Columns(3).Visible = True
                 grdTimes.Columns(3).HeaderText = myParent.Lang.garnovexTimeCatcher.TXT0021

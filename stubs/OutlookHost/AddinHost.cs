@@ -68,7 +68,8 @@ namespace OutlookHost
                         sub.SetValue("Class", t.FullName);
                         sub.SetValue("Assembly", t.Assembly.FullName);
                         sub.SetValue("RuntimeVersion", t.Assembly.ImageRuntimeVersion);
-                        sub.SetValue("CodeBase", t.Assembly.CodeBase);
+                        // regasm writes "file:///" + the full path with forward slashes (file:///C:/dir/a.dll); here the full path starts with "/".
+                        sub.SetValue("CodeBase", "file:///" + t.Assembly.Location);
                     }
                 }
                 CallRegistrationFunction(t, typeof(ComRegisterFunctionAttribute));

@@ -238,9 +238,11 @@ namespace OutlookHost
         {
             Form dialog = new Form { Text = "Options", ClientSize = new Size(560, 460), StartPosition = FormStartPosition.CenterParent, MinimizeBox = false, MaximizeBox = false };
             TabControl pages = new TabControl { Dock = DockStyle.Fill };
+            Size largest = Size.Empty;
             foreach (KeyValuePair<object, string> page in host.Application.CollectOptionsPages().List)
             {
                 Control control = page.Key as Control ?? (Control)Interaction.CreateObject((string)page.Key);
+                largest = new Size(Math.Max(largest.Width, control.Width), Math.Max(largest.Height, control.Height));
                 control.Dock = DockStyle.Fill;
                 TabPage tab = new TabPage(page.Value);
                 tab.Controls.Add(control);
@@ -251,6 +253,8 @@ namespace OutlookHost
             buttons.Controls.Add(ok);
             dialog.Controls.Add(pages);
             dialog.Controls.Add(buttons);
+            // Large enough for the largest page (with the tabs and the button row).
+            dialog.ClientSize = new Size(Math.Max(dialog.ClientSize.Width, largest.Width + 16), Math.Max(dialog.ClientSize.Height, largest.Height + 70));
             dialog.AcceptButton = ok;
             return dialog;
         }

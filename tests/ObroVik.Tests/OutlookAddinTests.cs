@@ -83,7 +83,7 @@ namespace ObroVik.Tests
                     AddinHost.Register(AssemblyPath);
 
                     using (RegistryKey server = Registry.ClassesRoot.OpenSubKey(@"CLSID\" + Clsid + @"\InprocServer32"))
-                        Assert.Equal(typeof(SampleAddin).Assembly.CodeBase, server.GetValue("CodeBase"));
+                        Assert.Equal("file:///" + AssemblyPath, server.GetValue("CodeBase"));
                     using (RegistryKey clsid = Registry.ClassesRoot.OpenSubKey(ProgId + @"\CLSID"))
                         Assert.Equal(Clsid, clsid.GetValue(""));
                     using (RegistryKey key = hive.OpenSubKey(addinKey))

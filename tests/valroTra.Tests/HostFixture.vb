@@ -1,0 +1,136 @@
+Imports System.IO
+Imports Microsoft.Win32
+Imports ObroVik.MSO
+Imports OutlookHost
+Imports Outlook = Microsoft.Office.Interop.Outlook
+
+' Mono's WinForms and libgdiplus crash when forms are built on two threads at once.
+<Assembly: Xunit.CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' valroTra started as a user starts it (README: OutlookHost.exe /register valroTra.dll /version ...):
+''' registered as regasm /codebase does, loaded by its ProgId from the registry, connected to the host's
+''' Outlook and started, and the host's explorer window shown. Each session is a
+''' fresh install: no settings under HKCU\Software\GarbeVio\valroTra and an empty per-user data folder
+''' (Mono's LocalApplicationData is $XDG_DATA_HOME, which points at a temporary folder of this test run).
+''' Dispose shuts the host down and removes the registration, the settings and the data files.
+''' </summary>
+Public NotInheritable Class HostFixture
+    Implements IDisposable
+
+    Public Const ProgId As String = "valroTra.OutlookAddIn"
+    Public Const SettingsKey As String = "Software\GarbeVio\valroTra"
+
+    ''' <summary>The add-in in the test's output folder, with its Language folder and template files beside it.</summary>
+    Public Shared ReadOnly AddinFile As String = GetType(OutlookAddIn).Assembly.Location
+
+    ''' <summary>The per-user data folder (LocalApplicationData) while the tests run.</summary>
+    Public Shared ReadOnly DataFolder As String = Path.Combine(Path.GetTempPath(), "valroTra.Tests-" & Process.GetCurrentProcess().Id.ToString())
+
+    Shared Sub New()
+        Environment.SetEnvironmentVariable("XDG_DATA_HOME", DataFolder)
+    End Sub
+
+    ''' <summary>
+    ''' Registers the add-in on a fresh install, lets prepare set settings or files, then starts a host of
+    ''' that Outlook version ("14.0.0.0" draws the ribbon, "12.0.0.0" the command bars).
+    ''' </summary>
+    Public Sub New(version As String, Optional prepare As Action = Nothing)
+        ' The registration is not removed first: unregistering creates the add-in, whose language
+        ' texts find their folder through the registration.
+        RemoveUserData()
+        Directory.CreateDirectory(DataFolder)
+        AddinHost.Register(AddinFile)
+        If prepare IsNot Nothing Then prepare()
+
+        Host = New AddinHost(New Outlook.Application With {.Version = version})
+        Window = New ExplorerWindow(Host)
+        Addin = DirectCast(Host.Connect(AddinHost.RegisteredAddins().Single(Function(p) String.Equals(p, ProgId, StringComparison.OrdinalIgnoreCase))), OutlookAddIn)
+        Host.StartupComplete()
+        Window.Show()
+        Application.DoEvents()
+    End Sub
+
+    Public ReadOnly Property Host As AddinHost
+    Public ReadOnly Property Window As ExplorerWindow
+    Public ReadOnly Property Addin As OutlookAddIn
+
+    Public ReadOnly Property Explorer As Outlook.Explorer
+        Get
+            Return Host.Application.ActiveExplorer()
+        End Get
+    End Property
+
+    ''' <summary>The pane docked in the explorer's view area, or Nothing while the folder's items show.</summary>
+    Public Function Pane() As Form
+        Return Explorer.ViewArea.Controls.OfType(Of Form)().FirstOrDefault()
+    End Function
+
+    ''' <summary>The host's button of a command bar button (found by its ControlTag), or Nothing while it is not shown.</summary>
+    Public Function Button(control As OBDELIXCommandBarButton) As ToolStripItem
+        Return Item(control.ControlTag)
+    End Function
+
+    ''' <summary>The host's button of a ribbon button or dialog launcher (found by its Id), or Nothing while it is not shown.</summary>
+    Public Function Button(control As OBDELIXRibbonControlBase) As ToolStripItem
+        Return Item(control.Id)
+    End Function
+
+    Private Function Item(name As String) As ToolStripItem
+        Application.DoEvents()
+        Return All(Window).OfType(Of ToolStrip)().SelectMany(Function(s) s.Items.Cast(Of ToolStripItem)()).SingleOrDefault(Function(i) i.Name = name)
+    End Function
+
+    ''' <summary>Clicks the host's button of an add-in control as a user does; returns the dialogs it opened (see Run).</summary>
+    Public Function Click(control As OBDELIXCommandBarButton) As List(Of Form)
+        Return Run(Sub() Button(control).PerformClick())
+    End Function
+
+    Public Function Click(control As OBDELIXRibbonControlBase) As List(Of Form)
+        Return Run(Sub() Button(control).PerformClick())
+    End Function
+
+    ''' <summary>
+    ''' Runs action and returns the modal windows that opened meanwhile (a dialog, an error report, a
+    ''' message box, a licence notice): each is closed as soon as it shows, so that the action returns.
+    ''' </summary>
+    Public Shared Function Run(action As Action) As List(Of Form)
+        Dim opened As New List(Of Form)
+        Using watch As New Windows.Forms.Timer With {.Interval = 100}
+            AddHandler watch.Tick, Sub()
+                                       For Each f As Form In Application.OpenForms.Cast(Of Form)().ToArray()
+                                           If f.Modal AndAlso f.Visible AndAlso Not opened.Contains(f) Then
+                                               opened.Add(f)
+                                               f.Close()
+                                           End If
+                                       Next
+                                   End Sub
+            watch.Start()
+            action()
+        End Using
+        Return opened
+    End Function
+
+    ''' <summary>A control and everything inside it.</summary>
+    Public Shared Function All(parent As Control) As IEnumerable(Of Control)
+        Return parent.Controls.Cast(Of Control)().SelectMany(Function(c) {c}.Concat(All(c)))
+    End Function
+
+    ''' <summary>The window's text and the texts inside it, for assertion messages.</summary>
+    Public Shared Function TextOf(window As Control) As String
+        Return window.GetType().Name & ": " & String.Join(" | ", {window}.Concat(All(window)).Select(Function(c) c.Text).Where(Function(t) t <> ""))
+    End Function
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Host.Shutdown()
+        Window.Dispose()
+        AddinHost.Unregister(AddinFile)
+        RemoveUserData()
+    End Sub
+
+    Private Shared Sub RemoveUserData()
+        Registry.CurrentUser.DeleteSubKeyTree(SettingsKey, False)
+        If Directory.Exists(DataFolder) Then Directory.Delete(DataFolder, True)
+    End Sub
+
+End Class
