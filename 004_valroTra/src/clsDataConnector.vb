@@ -305,13 +305,9 @@ Public Class clsDataConnector
             Connection.ConnectionString = SqlServerConnectionString
             Connection.Open()
             Command.CommandType = CommandType.Text
-            Command.CommandText = sql
+            ' One batch: SCOPE_IDENTITY() in a batch of its own is NULL.
+            Command.CommandText = sql & "; SELECT SCOPE_IDENTITY()"
             Command.Connection = Connection
-            Command.ExecuteNonQuery()
-
-            sql = "SELECT SCOPE_IDENTITY()"
-            Command.Parameters.Clear()
-            Command.CommandText = sql
             absInfo.entryid = Command.ExecuteScalar().ToString
 
             absInfo.storeid = "garnovexAbsence"

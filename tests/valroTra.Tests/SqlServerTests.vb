@@ -152,6 +152,88 @@ Public Class SqlServerTests
         End Using
     End Sub
 
+    ''' <summary>The rows the absence calendar gets for the days from first to last (its filter, its 16 columns).</summary>
+    Private Shared Function CalendarRows(first As Date, last As Date, workflow As Boolean) As DataRow()
+        Dim store As New DataTable
+        For i As Integer = 0 To 15
+            store.Columns.Add()
+        Next
+        Dim restrict As String = "[ApptStart] < " & ToSqlString(last.AddDays(1)) & " AND [ApptEnd] > " & ToSqlString(first)
+        If workflow Then Call New clsDataConnector().LoadWorkflowAppointments(store, restrict) Else Call New clsDataConnector().LoadAbsenceAppointments(store, restrict)
+        Return store.Rows.Cast(Of DataRow)().ToArray()
+    End Function
+
+    <Fact>
+    Public Sub AbsencesAreCreatedEditedDeletedAndCountedInTheDatabase()
+        Using session As New HostFixture("14.0.0.0")
+            UseNewDatabase(clsSqlServerTester.enuModul.garnovexAbsence)
+            modSettings.DataStorage_garnovexAbsence = "SQL"
+            Dim monday As New Date(2024, 3, 4)
+            Dim reports As List(Of Form) = HostFixture.Run(
+                Sub()
+                    ' Saved as the new-absence dialog saves a kind whose calendar is "MS-SQL Server": Monday to Wednesday.
+                    Dim conn As New clsDataConnector
+                    Dim leave As New clsObjects.AbsenceItemInfo With {.personid = 1, .personname = "Anna", .personnumber = "0815", .absenceid = "1",
+                        .absencename = "Urlaub", .startdate = monday, .enddate = monday.AddDays(3), .alldayevent = True, .backcolor = -16711936, .note = "Ostsee"}
+                    conn.CreateAbsenceAppointment(leave)
+                    Dim doctor As New clsObjects.AbsenceItemInfo With {.personid = 2, .personname = "Ben", .personnumber = "0816", .absenceid = "2",
+                        .absencename = "Arzt", .startdate = monday.AddHours(8), .enddate = monday.AddHours(10), .alldayevent = False}
+                    conn.CreateAbsenceAppointment(doctor)
+                    Assert.Equal("garnovexAbsence", leave.storeid)
+
+                    ' Edited in the same run (the old row goes by its entry ID, the changed one comes): Monday and Tuesday.
+                    conn.DeleteAbsenceAppointment(CType(leave.entryid, Integer))
+                    leave.enddate = monday.AddDays(2)
+                    conn.CreateAbsenceAppointment(leave)
+                    Assert.Equal({"Urlaub (Anna)", "Arzt (Ben)"}, CalendarRows(monday, monday.AddDays(6), False).Select(Function(r) r(0).ToString()).OrderByDescending(Function(s) s))
+
+                    ' The statistic of the week (taken time is shown negative): two working days of leave, 120 minutes at the doctor's.
+                    Dim statistic As New clsStatisticData
+                    Call New clsDataConnector().LoadAbsenceAppointments(statistic, monday, monday.AddDays(6), New clsHoliday, New clsPersonalAccountsData)
+                    Assert.Equal("-2d 0h 0m", statistic.GetStatisticData("Anna", "0815", "1", "Urlaub"))
+                    Assert.Equal("-0d 0h 120m", statistic.GetStatisticData("Ben", "0816", "2", "Arzt"))
+
+                    conn.DeleteAbsenceAppointment(CType(doctor.entryid, Integer))
+                    Dim rows As DataRow() = CalendarRows(monday, monday.AddDays(6), False)
+                    Assert.Equal({"Urlaub (Anna)"}, rows.Select(Function(r) r(0).ToString()))
+                    Assert.Equal({monday.ToString(), monday.AddDays(2).ToString(), "True", "Ostsee", leave.entryid, "-16711936"},
+                                 {rows(0)(1), rows(0)(2), rows(0)(3), rows(0)(15), rows(0)(13), rows(0)(9)}.Select(Function(v) v.ToString()))
+                    ' The next week shows nothing.
+                    Assert.Empty(CalendarRows(monday.AddDays(7), monday.AddDays(13), False))
+                End Sub)
+            Assert.Empty(reports.Select(AddressOf HostFixture.TextOf))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AnApprovedRequestsAppointmentActionOnTheDatabaseWritesAWorkflowRow()
+        Using session As New HostFixture("14.0.0.0")
+            UseNewDatabase(clsSqlServerTester.enuModul.garnovexAbsence)
+            modSettings.DataStorage_garnovexAbsence = "SQL"
+            ' The appointment action of the kind "Urlaub": calendar "MS-SQL Server", shown anonymous.
+            Dim actionList As New clsApptAction ' creates the empty action file and its setting
+            Dim actions As New DataSet
+            actions.ReadXml(modSettings.AppointmentActionFile, XmlReadMode.ReadSchema)
+            actions.Tables("AppointmentAction").Rows.Add("20240301120000", "1", "Urlaub", "MS-SQL Server", "MS-SQL Server", "MS-SQL Server", False, True)
+            actions.WriteXml(modSettings.AppointmentActionFile, XmlWriteMode.WriteSchema)
+            Dim request As New clsWorkflow With {.AntragstellerName = "Anna", .AntragstellerPersNr = "0815", .AntragsartID = "1", .AntragsartText = "Urlaub",
+                .DatumVon = New Date(2024, 3, 4), .DatumBis = New Date(2024, 3, 5), .ZeitAngegeben = False, .Bemerkung = "genehmigt"}
+
+            Dim rows As DataRow() = Nothing
+            Dim reports As List(Of Form) = HostFixture.Run(
+                Sub()
+                    CreateAppointmentOnApproval(request, session.Addin.objLang)
+                    rows = CalendarRows(New Date(2024, 3, 4), New Date(2024, 3, 10), True)
+                End Sub)
+
+            Assert.Empty(reports.Select(AddressOf HostFixture.TextOf))
+            Dim row As DataRow = rows.Single()
+            Assert.Equal({session.Addin.objLang.garnovexWorkflow.TXT0127 & " (Anna)", New Date(2024, 3, 4).ToString(), New Date(2024, 3, 6).ToString(), "True", "Anonym", "garnovexWorkflow", "genehmigt"},
+                         {row(0), row(1), row(2), row(3), row(7), row(14), row(15)}.Select(Function(v) v.ToString()))
+            Assert.Empty(CalendarRows(New Date(2024, 3, 4), New Date(2024, 3, 10), False))
+        End Using
+    End Sub
+
     <Fact>
     Public Sub TheCheckStopsAtThePlaceholderTheUnreachableServerTheMissingDatabaseAndTheMissingTables()
         Using session As New HostFixture("14.0.0.0")
