@@ -42,7 +42,10 @@ Public NotInheritable Class HostFixture
         Directory.CreateDirectory(DataFolder)
         AddinHost.Register(AddinFile)
         If prepare IsNot Nothing Then prepare()
+        Start(version)
+    End Sub
 
+    Private Sub Start(version As String)
         Host = New AddinHost(New Outlook.Application With {.Version = version})
         Window = New ExplorerWindow(Host)
         Addin = DirectCast(Host.Connect(AddinHost.RegisteredAddins().Single(Function(p) String.Equals(p, ProgId, StringComparison.OrdinalIgnoreCase))), OutlookAddIn)
@@ -51,9 +54,16 @@ Public NotInheritable Class HostFixture
         Application.DoEvents()
     End Sub
 
-    Public ReadOnly Property Host As AddinHost
-    Public ReadOnly Property Window As ExplorerWindow
-    Public ReadOnly Property Addin As OutlookAddIn
+    ''' <summary>Closes Outlook and starts it again on the same install: its settings and data files stay.</summary>
+    Public Sub Restart()
+        Host.Shutdown()
+        Window.Dispose()
+        Start(Host.Application.Version)
+    End Sub
+
+    Public Property Host As AddinHost
+    Public Property Window As ExplorerWindow
+    Public Property Addin As OutlookAddIn
 
     Public ReadOnly Property Explorer As Outlook.Explorer
         Get
@@ -92,16 +102,17 @@ Public NotInheritable Class HostFixture
 
     ''' <summary>
     ''' Runs action and returns the modal windows that opened meanwhile (a dialog, an error report, a
-    ''' message box, a licence notice): each is closed as soon as it shows, so that the action returns.
+    ''' message box, a licence notice): each is closed as soon as it shows, so that the action returns,
+    ''' or given to answer, which closes it as a user does.
     ''' </summary>
-    Public Shared Function Run(action As Action) As List(Of Form)
+    Public Shared Function Run(action As Action, Optional answer As Action(Of Form) = Nothing) As List(Of Form)
         Dim opened As New List(Of Form)
         Using watch As New Windows.Forms.Timer With {.Interval = 100}
             AddHandler watch.Tick, Sub()
                                        For Each f As Form In Application.OpenForms.Cast(Of Form)().ToArray()
                                            If f.Modal AndAlso f.Visible AndAlso Not opened.Contains(f) Then
                                                opened.Add(f)
-                                               f.Close()
+                                               If answer Is Nothing Then f.Close() Else answer(f)
                                            End If
                                        Next
                                    End Sub
