@@ -95,7 +95,7 @@ Public Class frmSMS
         Dim pos As Integer = txtText.SelectionStart
 
         If txtText.Text.StartsWith(" ") Then txtText.Text = txtText.Text.Substring(1)    'Leerzeichen am Anfang nicht erlaubt
-        txtText.Text = txtText.Text.Replace(vbCrLf, " ")                                 'newline durch leerzeichen ersetzen
+        txtText.Text = txtText.Text.Replace(Environment.NewLine, " ")                    'newline durch leerzeichen ersetzen
         txtText.Text = txtText.Text.Replace("  ", " ")                                   'doppelte Leerzeichen durch einfache ersetzen
 
         txtText.SelectionStart = pos
@@ -229,6 +229,12 @@ Public Class frmSMS
     End Sub
 
     Private Sub grdEmpfänger_CellEndEdit(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles grdEmpfänger.CellEndEdit
+        ' Mono ends the edit of the grid's new row before it stores the typed number there and
+        ' adds the next new row, so the check runs again once that is done.
+        If grdEmpfänger.Rows.Item(e.RowIndex).IsNewRow Then
+            BeginInvoke(New Action(Sub() If e.RowIndex < grdEmpfänger.Rows.Count - 1 Then grdEmpfänger_CellEndEdit(sender, e)))
+            Exit Sub
+        End If
         ' Only edits of the number column trigger a check, and an empty cell is skipped.
         If e.ColumnIndex = 0 And grdEmpfänger.Rows.Item(e.RowIndex).Cells(0).Value IsNot Nothing Then
             Call CheckIntNumberFormat(e.RowIndex)

@@ -245,10 +245,10 @@ Module modSettings
             End If
         End Get
         Set(ByVal value As String)
-            ' value must not be Nothing, because StartsWith is called on it first. Replace
-            ' substitutes each "00" in the string, so "0049" is stored as "+49". A value that
-            ' already starts with "+" is stored as given.
-            If value.StartsWith("00") Then value = value.Replace("00", "+")
+            ' value must not be Nothing, because StartsWith is called on it first. Only the
+            ' leading "00" becomes "+", so "0049" is stored as "+49" and "00500" as "+500". A
+            ' value that already starts with "+" is stored as given.
+            If value.StartsWith("00") Then value = "+" & value.Substring(2)
 
             RegKey = Registry.CurrentUser.CreateSubKey(_garnovexSMS)
             RegKey.SetValue("DiallingCode", value)

@@ -1,4 +1,4 @@
-// Stand-in for Outlook's explorer window: folder list, the current folder's items in the view area, command bars or ribbon, Options dialog.
+// Stand-in for Outlook's explorer window: folder list, the current folder's items in the view area, command bars or ribbon, Options dialog, New Contact and New Contact Group (File menu).
 using System;
 using System.Collections.Generic;
 using System.Drawing;
@@ -23,7 +23,7 @@ namespace OutlookHost
         private readonly Outlook.Explorer explorer;
         private readonly Panel barsArea = new Panel { Dock = DockStyle.Top };
         private readonly TreeView folders = new TreeView { Dock = DockStyle.Left, Width = 220, HideSelection = false };
-        private readonly ListView items = new ListView { Dock = DockStyle.Fill, View = View.Details, FullRowSelect = true, HideSelection = false };
+        private readonly ListView items = new ListView { Dock = DockStyle.Fill, View = View.Details, FullRowSelect = true, HideSelection = false, ShowItemToolTips = true };
         private readonly Panel viewArea = new Panel { Dock = DockStyle.Fill, BackColor = Color.FromArgb(213, 228, 242) };
         private Outlook.Items shownItems;
         private bool rebuildPending;
@@ -44,6 +44,10 @@ namespace OutlookHost
 
             folders.AfterSelect += FolderChosen;
             MenuStrip menu = new MenuStrip();
+            ToolStripMenuItem file = new ToolStripMenuItem("File");
+            file.DropDownItems.Add("New Contact...", null, (s, e) => ContactDialog.NewContact(this, host.Application));
+            file.DropDownItems.Add("New Contact Group...", null, (s, e) => ContactDialog.NewContactGroup(this, host.Application));
+            menu.Items.Add(file);
             ToolStripMenuItem tools = new ToolStripMenuItem("Tools");
             tools.DropDownItems.Add("Options...", null, (s, e) => { using (Form d = CreateOptionsDialog()) d.ShowDialog(this); });
             menu.Items.Add(tools);
@@ -132,7 +136,7 @@ namespace OutlookHost
                 Outlook.MailItem mail = item as Outlook.MailItem;
                 Outlook.AppointmentItem appointment = item as Outlook.AppointmentItem;
                 string date = mail != null ? mail.ReceivedTime.ToString("g") : appointment != null ? appointment.Start.ToString("g") : "";
-                items.Items.Add(new ListViewItem(new[] { item.Subject ?? "", mail != null ? mail.SenderName ?? "" : "", date }) { Tag = item });
+                items.Items.Add(new ListViewItem(new[] { item.Subject ?? "", mail != null ? mail.SenderName ?? "" : "", date }) { Tag = item, ToolTipText = item.Body });
             }
             items.EndUpdate();
         }
