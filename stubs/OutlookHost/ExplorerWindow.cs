@@ -1,4 +1,4 @@
-// Stand-in for Outlook's explorer window: folder list, the current folder's items in the view area, command bars or ribbon, Options dialog, New Contact and New Contact Group (File menu).
+// Stand-in for Outlook's explorer window: folder list, the current folder's items in the view area, command bars or ribbon, Options dialog, New Contact and New Contact Group (File menu), an item opened by a double click.
 using System;
 using System.Collections.Generic;
 using System.Drawing;
@@ -23,7 +23,7 @@ namespace OutlookHost
         private readonly Outlook.Explorer explorer;
         private readonly Panel barsArea = new Panel { Dock = DockStyle.Top };
         private readonly TreeView folders = new TreeView { Dock = DockStyle.Left, Width = 220, HideSelection = false };
-        private readonly ListView items = new ListView { Dock = DockStyle.Fill, View = View.Details, FullRowSelect = true, HideSelection = false, ShowItemToolTips = true };
+        private readonly ListView items = new ListView { Dock = DockStyle.Fill, View = View.Details, FullRowSelect = true, HideSelection = false };
         private readonly Panel viewArea = new Panel { Dock = DockStyle.Fill, BackColor = Color.FromArgb(213, 228, 242) };
         private Outlook.Items shownItems;
         private bool rebuildPending;
@@ -39,6 +39,7 @@ namespace OutlookHost
             items.Columns.Add("From", 200);
             items.Columns.Add("Date", 160);
             items.SelectedIndexChanged += ItemsSelected;
+            items.DoubleClick += ItemOpened;
             viewArea.Controls.Add(items);
             explorer.ViewArea = viewArea;
 
@@ -136,9 +137,17 @@ namespace OutlookHost
                 Outlook.MailItem mail = item as Outlook.MailItem;
                 Outlook.AppointmentItem appointment = item as Outlook.AppointmentItem;
                 string date = mail != null ? mail.ReceivedTime.ToString("g") : appointment != null ? appointment.Start.ToString("g") : "";
-                items.Items.Add(new ListViewItem(new[] { item.Subject ?? "", mail != null ? mail.SenderName ?? "" : "", date }) { Tag = item, ToolTipText = item.Body });
+                items.Items.Add(new ListViewItem(new[] { item.Subject ?? "", mail != null ? mail.SenderName ?? "" : "", date }) { Tag = item });
             }
             items.EndUpdate();
+        }
+
+        /// <summary>A double click shows the item's subject and body, as Outlook opens an item.</summary>
+        private void ItemOpened(object sender, EventArgs e)
+        {
+            if (items.SelectedItems.Count == 0) return;
+            Outlook.OutlookItem item = (Outlook.OutlookItem)items.SelectedItems[0].Tag;
+            MessageBox.Show(this, item.Body ?? "", item.Subject ?? "");
         }
 
         private void ItemsSelected(object sender, EventArgs e)
