@@ -23,23 +23,16 @@ Public Class SMSTests
 
     ''' <summary>Clicks the add button and, in the address book, puts the entries whose names are given into the recipient list, then OK.</summary>
     Private Shared Sub PickFromAddressBook(pane As frmSMS, ParamArray names As String())
-        Dim shown As Form = Nothing
-        Using watch As New Windows.Forms.Timer With {.Interval = 100}
-            AddHandler watch.Tick, Sub()
-                                       Dim book = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Modal AndAlso f.Visible)
-                                       If book Is Nothing OrElse book Is shown Then Return
-                                       shown = book
-                                       Dim all As ListBox = book.Controls.OfType(Of ListBox)().First()
-                                       For i As Integer = 0 To all.Items.Count - 1
-                                           all.SetSelected(i, names.Any(Function(n) all.Items(i).ToString().StartsWith(n)))
-                                       Next
-                                       HostFixture.All(book).OfType(Of Button)().Single(Function(b) b.Text = "Empfänger").PerformClick()
-                                       HostFixture.All(book).OfType(Of Button)().Single(Function(b) b.Text = "OK").PerformClick()
-                                   End Sub
-            watch.Start()
-            pane.btnAdd.PerformClick()
-        End Using
-        Assert.Equal("SMS Empfänger auswählen", shown.Text)
+        Dim book As Form = HostFixture.Run(Sub() pane.btnAdd.PerformClick(),
+            Sub(f)
+                Dim all As ListBox = f.Controls.OfType(Of ListBox)().First()
+                For i As Integer = 0 To all.Items.Count - 1
+                    all.SetSelected(i, names.Any(Function(n) all.Items(i).ToString().StartsWith(n)))
+                Next
+                HostFixture.All(f).OfType(Of Button)().Single(Function(b) b.Text = "Empfänger").PerformClick()
+                HostFixture.All(f).OfType(Of Button)().Single(Function(b) b.Text = "OK").PerformClick()
+            End Sub).Single()
+        Assert.Equal("SMS Empfänger auswählen", book.Text)
     End Sub
 
     ''' <summary>Types a number into a row of the grid (the last row is the new one) and ends the edit.</summary>
@@ -226,17 +219,13 @@ Public Class SMSTests
         Using session As New HostFixture("14.0.0.0")
             Dim pane As frmSMS = OpenPane(session)
             Dim shown As String = Nothing
-            Using watch As New Windows.Forms.Timer With {.Interval = 100}
-                AddHandler watch.Tick, Sub()
-                                           Dim config = Application.OpenForms.OfType(Of frmSMS_Config)().FirstOrDefault(Function(f) f.Visible)
-                                           If config Is Nothing OrElse shown IsNot Nothing Then Return
-                                           shown = config.Text & " " & config.txtLandesvorwahl.Text
-                                           config.txtLandesvorwahl.Text = typed
-                                           config.btnSpeichern.PerformClick()
-                                       End Sub
-                watch.Start()
-                pane.btnKonfiguration.PerformClick()
-            End Using
+            HostFixture.Run(Sub() pane.btnKonfiguration.PerformClick(),
+                Sub(f)
+                    Dim config = DirectCast(f, frmSMS_Config)
+                    shown = config.Text & " " & config.txtLandesvorwahl.Text
+                    config.txtLandesvorwahl.Text = typed
+                    config.btnSpeichern.PerformClick()
+                End Sub)
             Assert.Equal("garnovexSMS - Konfiguration +49", shown)
 
             Assert.Equal(saved, DiallingCode)
