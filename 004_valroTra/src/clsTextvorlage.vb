@@ -55,7 +55,8 @@ Class clsTextvorlage
 
     ''' <summary>
     ''' Binds the grid to the table. ID and AppTypeID stay hidden; the ID column is what the
-    ''' Edit and Delete buttons read from the selected row.
+    ''' Edit and Delete buttons read from the selected row. Mono makes the columns again when the
+    ''' grid is first shown on its tab page, so they are laid out after each binding.
     ''' </summary>
     Friend Sub FillDataGridView(ByRef dgView As DataGridView)
         Try
@@ -63,20 +64,27 @@ Class clsTextvorlage
 
             If dtTemplates Is Nothing Then Exit Sub
 
+            RemoveHandler dgView.DataBindingComplete, AddressOf SetColumns
+            AddHandler dgView.DataBindingComplete, AddressOf SetColumns
             dgView.DataSource = dtTemplates
-
-            dgView.Columns("ID").Visible = False
-            dgView.Columns("AppTypeID").Visible = False
-
-            dgView.Columns("AppTypeName").Width = 120
-            dgView.Columns("AppTypeName").HeaderText = objLang.garnovexWorkflow.TXT0004
-
-            dgView.Columns("Commenttext").HeaderText = objLang.garnovexWorkflow.TXT0120
-            dgView.Columns("Commenttext").AutoSizeMode = DataGridViewAutoSizeColumnMode.Fill
+            SetColumns(dgView, Nothing)
 
         Catch ex As Exception
             dgView.Columns.Clear()
         End Try
+    End Sub
+
+    Private Sub SetColumns(ByVal sender As Object, ByVal e As DataGridViewBindingCompleteEventArgs)
+        Dim dgView As DataGridView = DirectCast(sender, DataGridView)
+
+        dgView.Columns("ID").Visible = False
+        dgView.Columns("AppTypeID").Visible = False
+
+        dgView.Columns("AppTypeName").Width = 120
+        dgView.Columns("AppTypeName").HeaderText = objLang.garnovexWorkflow.TXT0004
+
+        dgView.Columns("Commenttext").HeaderText = objLang.garnovexWorkflow.TXT0120
+        dgView.Columns("Commenttext").AutoSizeMode = DataGridViewAutoSizeColumnMode.Fill
     End Sub
 
     ''' <summary>

@@ -142,9 +142,9 @@ Public Class frmWorkflowEntscheidung_Config
         btnApptAdd.Enabled = AllowAddEditDeleteAppointmentAction
         btnApptEdit.Enabled = AllowAddEditDeleteAppointmentAction
         btnApptDelete.Enabled = AllowAddEditDeleteAppointmentAction
-        btnEMailAdd.Enabled = AllowAddEditDeleteAppointmentAction
-        btnEMailEdit.Enabled = AllowAddEditDeleteAppointmentAction
-        btnEMailDelete.Enabled = AllowAddEditDeleteAppointmentAction
+        btnEMailAdd.Enabled = AllowAddEditDeleteEMailAction
+        btnEMailEdit.Enabled = AllowAddEditDeleteEMailAction
+        btnEMailDelete.Enabled = AllowAddEditDeleteEMailAction
 
         'Feiertagsdateien abfüllen und -Checkboxen setzen
         txtHolidayFile.Text = HolidayListFile

@@ -1,4 +1,4 @@
-// Stand-in for Outlook's explorer window: folder list, the current folder's items in the view area, command bars or ribbon, Options dialog, New Contact and New Contact Group (File menu), an item opened by a double click.
+// Stand-in for Outlook's explorer window: folder list, the current folder's items and a reading pane in the view area, command bars or ribbon, Options dialog, New Contact and New Contact Group (File menu), an item opened by a double click.
 using System;
 using System.Collections.Generic;
 using System.Drawing;
@@ -25,8 +25,9 @@ namespace OutlookHost
         private readonly TreeView folders = new TreeView { Dock = DockStyle.Left, Width = 220, HideSelection = false };
         private readonly ListView items = new ListView { Dock = DockStyle.Fill, View = View.Details, FullRowSelect = true, HideSelection = false };
         private readonly Panel viewArea = new Panel { Dock = DockStyle.Fill, BackColor = Color.FromArgb(213, 228, 242) };
+        private readonly TextBox reading = new TextBox { Dock = DockStyle.Bottom, Height = 200, Multiline = true, ReadOnly = true, ScrollBars = ScrollBars.Vertical, BackColor = SystemColors.Window };
         private Outlook.Items shownItems;
-        private bool rebuildPending;
+        private bool rebuildPending, filling;
 
         public ExplorerWindow(AddinHost host)
         {
@@ -40,7 +41,12 @@ namespace OutlookHost
             items.Columns.Add("Date", 160);
             items.SelectedIndexChanged += ItemsSelected;
             items.DoubleClick += ItemOpened;
-            viewArea.Controls.Add(items);
+            // The item list above the reading pane; an add-in's pane covers both.
+            Panel list = new Panel { Dock = DockStyle.Fill };
+            list.Controls.Add(items);
+            list.Controls.Add(new Splitter { Dock = DockStyle.Bottom });
+            list.Controls.Add(reading);
+            viewArea.Controls.Add(list);
             explorer.ViewArea = viewArea;
 
             folders.AfterSelect += FolderChosen;
@@ -61,6 +67,7 @@ namespace OutlookHost
             MainMenuStrip = menu;
 
             explorer.FolderSwitch += ShowFolder;
+            host.Application.Session.Folders.FolderAdd += FolderAdded;   // another user's mailbox opened
             explorer.CommandBars.OnUpdate += RequestRebuild;
             host.Changed += RequestRebuild;
             FillFolders();
@@ -128,8 +135,11 @@ namespace OutlookHost
 
         private void ItemsChanged(object item) { FillItems(); }
 
+        /// <summary>Lists the items again; those selected stay selected (an add-in may change an item while the selection changes).</summary>
         private void FillItems()
         {
+            List<object> keep = items.SelectedItems.Cast<ListViewItem>().Select(i => i.Tag).ToList();
+            filling = true;
             items.BeginUpdate();
             items.Items.Clear();
             foreach (Outlook.OutlookItem item in shownItems)
@@ -137,9 +147,41 @@ namespace OutlookHost
                 Outlook.MailItem mail = item as Outlook.MailItem;
                 Outlook.AppointmentItem appointment = item as Outlook.AppointmentItem;
                 string date = mail != null ? mail.ReceivedTime.ToString("g") : appointment != null ? appointment.Start.ToString("g") : "";
-                items.Items.Add(new ListViewItem(new[] { item.Subject ?? "", mail != null ? mail.SenderName ?? "" : "", date }) { Tag = item });
+                items.Items.Add(new ListViewItem(new[] { item.Subject ?? "", mail != null ? mail.SenderName ?? "" : "", date }) { Tag = item, Selected = keep.Contains(item) });
             }
             items.EndUpdate();
+            filling = false;
+            ShowReading();
+        }
+
+        /// <summary>The reading pane: the first selected item's header, marks, attachments, user properties and body.</summary>
+        private void ShowReading()
+        {
+            Outlook.OutlookItem item = items.SelectedItems.Count > 0 ? (Outlook.OutlookItem)items.SelectedItems[0].Tag : null;
+            if (item == null)
+            {
+                reading.Text = "";
+                return;
+            }
+            List<string> lines = new List<string>();
+            Outlook.MailItem mail = item as Outlook.MailItem;
+            Outlook.AppointmentItem appointment = item as Outlook.AppointmentItem;
+            if (mail != null)
+            {
+                lines.Add("From: " + mail.SenderName + "    To: " + string.Join("; ", mail.Recipients.Cast<Outlook.Recipient>().Select(r => r.Address)));
+                lines.Add("Importance: " + mail.Importance + "    Flag: " + mail.FlagStatus);
+                lines.Add("Attachments: " + string.Join("; ", mail.Attachments.Cast<Outlook.Attachment>().Select(a => a.FileName)));
+            }
+            if (appointment != null)
+            {
+                lines.Add("Start: " + appointment.Start.ToString("g") + "    End: " + appointment.End.ToString("g") + (appointment.AllDayEvent ? "    all day" : ""));
+                lines.Add("Location: " + appointment.Location + "    Busy status: " + appointment.BusyStatus + "    Mileage: " + appointment.Mileage);
+            }
+            foreach (Outlook.UserProperty p in item.UserProperties) lines.Add(p.Name + ": " + p.Value);
+            lines.Add("Subject: " + item.Subject);
+            lines.Add("");
+            lines.Add((item.Body ?? "").Replace("\r\n", "\n").Replace("\n", "\r\n"));
+            reading.Text = string.Join("\r\n", lines);
         }
 
         /// <summary>A double click shows the item's subject and body, as Outlook opens an item.</summary>
@@ -152,9 +194,12 @@ namespace OutlookHost
 
         private void ItemsSelected(object sender, EventArgs e)
         {
+            if (filling) return;
+            object[] chosen = items.SelectedItems.Cast<ListViewItem>().Select(i => i.Tag).ToArray();
             explorer.ClearSelection();
-            foreach (ListViewItem item in items.SelectedItems)
-                explorer.AddToSelection(item.Tag);
+            foreach (object item in chosen)
+                explorer.AddToSelection(item);
+            ShowReading();
         }
         #endregion
 
@@ -277,6 +322,7 @@ namespace OutlookHost
             if (disposing)
             {
                 explorer.FolderSwitch -= ShowFolder;
+                host.Application.Session.Folders.FolderAdd -= FolderAdded;
                 explorer.CommandBars.OnUpdate -= RequestRebuild;
                 host.Changed -= RequestRebuild;
                 if (explorer.ViewArea == viewArea) explorer.ViewArea = null;

@@ -102,23 +102,39 @@ Public NotInheritable Class HostFixture
 
     ''' <summary>
     ''' Runs action and returns the modal windows that opened meanwhile (a dialog, an error report, a
-    ''' message box, a licence notice): each is closed as soon as it shows, so that the action returns,
-    ''' or given to answer, which closes it as a user does.
+    ''' message box, a licence notice): each is closed as soon as it shows, so that the action returns.
+    ''' With answers, the windows in turn get the next answer instead, run from the window's own message
+    ''' loop (so an answer may open further windows, which get the answers after it); the answer closes it.
     ''' </summary>
-    Public Shared Function Run(action As Action, Optional answer As Action(Of Form) = Nothing) As List(Of Form)
+    Public Shared Function Run(action As Action, ParamArray answers As Action(Of Form)()) As List(Of Form)
         Dim opened As New List(Of Form)
+        Dim queue As New Queue(Of Action(Of Form))(answers)
+        Dim failure As Exception = Nothing
         Using watch As New Windows.Forms.Timer With {.Interval = 100}
             AddHandler watch.Tick, Sub()
                                        For Each f As Form In Application.OpenForms.Cast(Of Form)().ToArray()
                                            If f.Modal AndAlso f.Visible AndAlso Not opened.Contains(f) Then
                                                opened.Add(f)
-                                               If answer Is Nothing Then f.Close() Else answer(f)
+                                               If queue.Count = 0 Then
+                                                   f.Close()
+                                               Else
+                                                   Dim reply As Action(Of Form) = queue.Dequeue()
+                                                   f.BeginInvoke(New Action(Sub()
+                                                                                Try
+                                                                                    reply(f)
+                                                                                Catch ex As Exception
+                                                                                    If failure Is Nothing Then failure = ex
+                                                                                    f.Close()
+                                                                                End Try
+                                                                            End Sub))
+                                               End If
                                            End If
                                        Next
                                    End Sub
             watch.Start()
             action()
         End Using
+        If failure IsNot Nothing Then Throw New Exception("An answer failed: " & failure.Message, failure)
         Return opened
     End Function
 
