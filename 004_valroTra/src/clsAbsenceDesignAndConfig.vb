@@ -114,7 +114,6 @@ Public Class clsAbsenceDesignAndConfig
             dgView.Columns(2).Width = 200
             dgView.Columns(2).HeaderText = objLang.garnovexAbsence.TXT0002
             dgView.Columns(2).SortMode = DataGridViewColumnSortMode.Automatic
-            dgView.Columns(2).AutoSizeMode = DataGridViewAutoSizeColumnMode.Fill
 
             dgView.Columns(3).Visible = False
             dgView.Columns(4).Visible = False
@@ -127,6 +126,9 @@ Public Class clsAbsenceDesignAndConfig
             dgView.Columns(7).Visible = False
             dgView.Columns(8).Visible = False
             dgView.Columns(9).Visible = False
+            ' Set after the other columns are hidden: Mono sizes a fill column once, when it is set, from
+            ' the columns visible then.
+            dgView.Columns(2).AutoSizeMode = DataGridViewAutoSizeColumnMode.Fill
 
         Catch ex As Exception
             dgView.Columns.Clear()

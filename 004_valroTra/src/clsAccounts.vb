@@ -107,11 +107,11 @@ Public Class clsAccounts
         Dim vyear, vmonth, vday As Integer
         Try
 
-            ' Characters 32-39 of the name are read as yyyyMMdd. A name that is too short or not
-            ' numeric there does not give a valid date.
-            vyear = CType(filename.Substring(32, 4), Integer)
-            vmonth = CType(filename.Substring(36, 2), Integer)
-            vday = CType(filename.Substring(38, 2), Integer)
+            ' Characters 37-44 of the name, after "garnovexAbsence_PersonalAccountsData_", are read
+            ' as yyyyMMdd. A name that is too short or not numeric there does not give a valid date.
+            vyear = CType(filename.Substring(37, 4), Integer)
+            vmonth = CType(filename.Substring(41, 2), Integer)
+            vday = CType(filename.Substring(43, 2), Integer)
         Catch ex As Exception
             HandleExeption(ex)
         End Try
@@ -129,11 +129,11 @@ Public Class clsAccounts
         Dim vyear, vmonth, vday As Integer
         Try
 
-            ' Characters 41-48 of the name hold the end date as yyyyMMdd, one character after the
+            ' Characters 46-53 of the name hold the end date as yyyyMMdd, one character after the
             ' start date.
-            vyear = CType(filename.Substring(41, 4), Integer)
-            vmonth = CType(filename.Substring(45, 2), Integer)
-            vday = CType(filename.Substring(47, 2), Integer)
+            vyear = CType(filename.Substring(46, 4), Integer)
+            vmonth = CType(filename.Substring(50, 2), Integer)
+            vday = CType(filename.Substring(52, 2), Integer)
         Catch ex As Exception
             HandleExeption(ex)
         End Try

@@ -256,7 +256,7 @@ End Class
 
 
 ''' <summary>
-''' Defaults for a new entry are Mo-Fr, 8 hours a day, 30 days annual and 0 remaining. Elements
+''' Defaults for a new entry are Monday to Friday, 8 hours a day, 30 days annual and 0 remaining. Elements
 ''' missing from the XML keep these values.
 ''' </summary>
 <Serializable()>
@@ -265,7 +265,7 @@ Public Class PersonalAccountsData
     Public Sub New()
         Me.PersName = String.Empty
         Me.PersNumber = String.Empty
-        Me.WorkingDays = "Mo-Fr"
+        Me.WorkingDays = New clsDateAndTime().DefaultWorkingDays
         Me.AnnualHoliday = "+30d 0h 0m"
         Me.RemainingHoliday = "+0d 0h 0m"
         Me.DailyWorkingTime = "+8h 0m"

@@ -157,6 +157,9 @@ Public Class frmAbsence_Config
         chkSaturdayIsNotWorkDay.Checked = Not SaturdayIsWorkDay
         chkSundayIsNotWorkDay.Checked = Not SundayIsWorkDay
 
+        ' Mono builds a bound grid's columns anew when its window is made (here when its tab first
+        ' shows), which drops the column settings below; so the windows are made first.
+        Dim gridHandles As IntPtr() = {grdPersonal.Handle, grdAbwesenheitenDefinition.Handle}
 
         objPersonal = New clsPersonal
         With objPersonal

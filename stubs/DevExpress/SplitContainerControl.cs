@@ -72,6 +72,20 @@ namespace DevExpress.XtraEditors
 
         protected override void OnLayout(LayoutEventArgs levent)
         {
+            Arrange();
+            base.OnLayout(levent);
+        }
+
+        /// <summary>The panels follow a new size at once, also while layout is suspended (as in InitializeComponent), so that the
+        /// controls placed in them afterwards are anchored to the panel's real size.</summary>
+        protected override void OnSizeChanged(EventArgs e)
+        {
+            Arrange();
+            base.OnSizeChanged(e);
+        }
+
+        private void Arrange()
+        {
             Panel1.Visible = _visibility != SplitPanelVisibility.Panel2;
             Panel2.Visible = _visibility != SplitPanelVisibility.Panel1;
             if (_visibility == SplitPanelVisibility.Panel1) Panel1.Bounds = ClientRectangle;
@@ -82,7 +96,6 @@ namespace DevExpress.XtraEditors
                 Panel1.Bounds = Along(0, bar, 0, Breadth);
                 Panel2.Bounds = Along(bar + BarSize, Math.Max(0, Length - bar - BarSize), 0, Breadth);
             }
-            base.OnLayout(levent);
         }
 
         protected override void OnPaint(PaintEventArgs e)
