@@ -76,12 +76,15 @@ namespace OutlookHost
         }
 
         #region Folders and items
+        /// <summary>Lists the folders again (Mono's tree selects other nodes meanwhile: no folder switch for those).</summary>
         private void FillFolders()
         {
+            filling = true;
             folders.Nodes.Clear();
             foreach (Outlook.MAPIFolder store in host.Application.Session.Folders)
                 folders.Nodes.Add(NodeOf(store));
             folders.ExpandAll();
+            filling = false;
         }
 
         private TreeNode NodeOf(Outlook.MAPIFolder folder)
@@ -110,6 +113,7 @@ namespace OutlookHost
 
         private void FolderChosen(object sender, TreeViewEventArgs e)
         {
+            if (filling) return;
             explorer.CurrentFolder = (Outlook.MAPIFolder)e.Node.Tag;
             if (explorer.CurrentFolder != e.Node.Tag) ShowFolder();
         }
