@@ -132,9 +132,15 @@ Public Class LauncherTests
     Private Shared Sub AnswerMessageBox(launcher As Process, keys As String)
         Dim window = Xdotool("search --sync --onlyvisible --name """ & Caption & """").Split({ControlChars.Lf}, StringSplitOptions.RemoveEmptyEntries).FirstOrDefault()
         Assert.True(window IsNot Nothing, "no message box came")
-        Threading.Thread.Sleep(500)
-        Xdotool("key --window " & window & " --delay 200 " & keys)
-        Threading.Thread.Sleep(1000)
+        ' On a busy machine a key can come before the box takes input: press again while it stays open.
+        For attempt = 1 To 3
+            Threading.Thread.Sleep(500 * attempt)
+            Xdotool("key --window " & window & " --delay 200 " & keys)
+            For wait = 1 To 10
+                Threading.Thread.Sleep(500)
+                If Not Xdotool("search --onlyvisible --name """ & Caption & """").Contains(window) Then Return
+            Next
+        Next
     End Sub
 
     Private Shared Function Xdotool(arguments As String) As String
