@@ -41,49 +41,38 @@ Public Class SqlServerTests
     ''' <summary>
     ''' Opens the module's configuration, chooses SQL Server, types the connection string and presses its Test
     ''' button; in the connection dialog that opens presses Test and then each create button as it shows,
-    ''' noting the pictures after each press. Any other window that opens (an error report, a message) is
-    ''' noted and closed. Returns the notes.
+    ''' noting the pictures after each press. Any further window (an error report, a message) is noted too.
     ''' </summary>
     Private Shared Function RunConnectionDialog(modul As clsSqlServerTester.enuModul, connection As String) As List(Of String)
         Dim notes As New List(Of String)
-        Dim driven As Boolean = False
-        Using watch As New Windows.Forms.Timer With {.Interval = 100}
-            AddHandler watch.Tick, Sub()
-                                       For Each f As Form In Application.OpenForms.Cast(Of Form)().ToArray()
-                                           Dim dialog As frmSqlServer_Config = TryCast(f, frmSqlServer_Config)
-                                           If dialog IsNot Nothing AndAlso dialog.Visible AndAlso Not driven Then
-                                               driven = True
-                                               For Each button As Button In {dialog.btnTest, dialog.btnCreateDatabase, dialog.btnCreateTablesAndProcedures}
-                                                   If button.Visible Then
-                                                       button.PerformClick()
-                                                       notes.Add(button.Name & " " & Shown(dialog))
-                                                   End If
-                                               Next
-                                               dialog.Close()
-                                           ElseIf dialog Is Nothing AndAlso f.Modal AndAlso f.Visible Then
-                                               notes.Add(HostFixture.TextOf(f))
-                                               f.Close()
-                                           End If
-                                       Next
-                                   End Sub
-            watch.Start()
-            If modul = clsSqlServerTester.enuModul.garnovexTimeCatcher Then
-                Using config As New frmTimeCatcher_Config
-                    config.Show()
-                    config.optSQL.PerformClick()
-                    config.txtConnectionString.Text = connection
-                    config.btnTest.PerformClick()
-                End Using
-            Else
-                Using config As New frmAbsence_Config
-                    config.Show()
-                    config.tabConfig.SelectedTab = config.pagGeneral
-                    config.optSQL.PerformClick()
-                    config.txtConnectionString.Text = connection
-                    config.btnTest.PerformClick()
-                End Using
-            End If
-        End Using
+        Dim press As Action(Of Form) = Sub(f)
+                                           Dim dialog As frmSqlServer_Config = DirectCast(f, frmSqlServer_Config)
+                                           For Each button As Button In {dialog.btnTest, dialog.btnCreateDatabase, dialog.btnCreateTablesAndProcedures}
+                                               If button.Visible Then
+                                                   button.PerformClick()
+                                                   notes.Add(button.Name & " " & Shown(dialog))
+                                               End If
+                                           Next
+                                           dialog.Close()
+                                       End Sub
+        Dim opened As List(Of Form)
+        If modul = clsSqlServerTester.enuModul.garnovexTimeCatcher Then
+            Using config As New frmTimeCatcher_Config
+                config.Show()
+                config.optSQL.PerformClick()
+                config.txtConnectionString.Text = connection
+                opened = HostFixture.Run(AddressOf config.btnTest.PerformClick, press)
+            End Using
+        Else
+            Using config As New frmAbsence_Config
+                config.Show()
+                config.tabConfig.SelectedTab = config.pagGeneral
+                config.optSQL.PerformClick()
+                config.txtConnectionString.Text = connection
+                opened = HostFixture.Run(AddressOf config.btnTest.PerformClick, press)
+            End Using
+        End If
+        notes.AddRange(opened.Skip(1).Select(AddressOf HostFixture.TextOf))
         Return notes
     End Function
 
