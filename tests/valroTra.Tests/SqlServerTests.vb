@@ -141,85 +141,128 @@ Public Class SqlServerTests
         End Using
     End Sub
 
-    ''' <summary>The rows the absence calendar gets for the days from first to last (its filter, its 16 columns).</summary>
-    Private Shared Function CalendarRows(first As Date, last As Date, workflow As Boolean) As DataRow()
-        Dim store As New DataTable
-        For i As Integer = 0 To 15
-            store.Columns.Add()
+    ''' <summary>
+    ''' Absences on the database: one person, Meier, Anna (1001), and the kind Urlaub (holiday-relevant,
+    ''' light green) whose calendar is "MS-SQL Server", in a fresh database with the absence script's tables.
+    ''' </summary>
+    Private Shared Sub UseDatabaseForAbsences()
+        UseNewDatabase(clsSqlServerTester.enuModul.garnovexAbsence)
+        DataStorage_garnovexAbsence = "SQL"
+        Dim persons As New DataSet
+        persons.ReadXml(PersonalListFile, XmlReadMode.ReadSchema)
+        persons.Tables("PersonalList").Rows.Add(1, "Meier, Anna", "1001", "Vertrieb", "", True)
+        persons.WriteXml(PersonalListFile, XmlWriteMode.WriteSchema)
+        Dim kinds As DataTable = New clsAbsenceDesignAndConfig().GetAbsenceList()
+        Dim kind As DataRow = kinds.Select("AbsenceID = '1'").Single()
+        For Each column As String In {"CalendarPath", "CalendarEntryID", "CalendarStoreID"}
+            kind(column) = "MS-SQL Server"
         Next
-        Dim restrict As String = "[ApptStart] < " & ToSqlString(last.AddDays(1)) & " AND [ApptEnd] > " & ToSqlString(first)
-        If workflow Then Call New clsDataConnector().LoadWorkflowAppointments(store, restrict) Else Call New clsDataConnector().LoadAbsenceAppointments(store, restrict)
-        Return store.Rows.Cast(Of DataRow)().ToArray()
+        kind("ForCalc") = True
+        kind("Backcolor") = Drawing.Color.LightGreen.ToArgb()
+        kinds.WriteXml(AbsenceDesignAndConfigFile, XmlWriteMode.WriteSchema)
+    End Sub
+
+    ''' <summary>Opens the absence calendar with its button, as a fresh pane (the view area shows the inbox first).</summary>
+    Private Shared Function OpenCalendar(session As HostFixture) As ucAbsenceCalendar
+        session.Explorer.CurrentFolder = session.Host.Application.Session.GetDefaultFolder(Microsoft.Office.Interop.Outlook.OlDefaultFolders.olFolderInbox)
+        Assert.Empty(session.Click(session.Addin.btnAbsence2).Select(AddressOf HostFixture.TextOf))
+        Return HostFixture.All(session.Pane()).OfType(Of ucAbsenceCalendar)().Single()
     End Function
 
-    <Fact>
-    Public Sub AbsencesAreCreatedEditedDeletedAndCountedInTheDatabase()
-        Using session As New HostFixture("14.0.0.0")
-            UseNewDatabase(clsSqlServerTester.enuModul.garnovexAbsence)
-            modSettings.DataStorage_garnovexAbsence = "SQL"
-            Dim monday As New Date(2024, 3, 4)
-            Dim reports As List(Of Form) = HostFixture.Run(
-                Sub()
-                    ' Saved as the new-absence dialog saves a kind whose calendar is "MS-SQL Server": Monday to Wednesday.
-                    Dim conn As New clsDataConnector
-                    Dim leave As New clsObjects.AbsenceItemInfo With {.personid = 1, .personname = "Anna", .personnumber = "0815", .absenceid = "1",
-                        .absencename = "Urlaub", .startdate = monday, .enddate = monday.AddDays(3), .alldayevent = True, .backcolor = -16711936, .note = "Ostsee"}
-                    conn.CreateAbsenceAppointment(leave)
-                    Dim doctor As New clsObjects.AbsenceItemInfo With {.personid = 2, .personname = "Ben", .personnumber = "0816", .absenceid = "2",
-                        .absencename = "Arzt", .startdate = monday.AddHours(8), .enddate = monday.AddHours(10), .alldayevent = False}
-                    conn.CreateAbsenceAppointment(doctor)
-                    Assert.Equal("garnovexAbsence", leave.storeid)
+    Private Shared Function Bars(calendar As ucAbsenceCalendar) As DataRow()
+        Return DirectCast(calendar.ctrlTimelineView.Storage.Appointments.DataSource, DataTable).Rows.Cast(Of DataRow)().Where(Function(r) r.RowState <> DataRowState.Deleted).ToArray()
+    End Function
 
-                    ' Edited in the same run (the old row goes by its entry ID, the changed one comes): Monday and Tuesday.
-                    conn.DeleteAbsenceAppointment(CType(leave.entryid, Integer))
-                    leave.enddate = monday.AddDays(2)
-                    conn.CreateAbsenceAppointment(leave)
-                    Assert.Equal({"Urlaub (Anna)", "Arzt (Ben)"}, CalendarRows(monday, monday.AddDays(6), False).Select(Function(r) r(0).ToString()).OrderByDescending(Function(s) s))
-
-                    ' The statistic of the week (taken time is shown negative): two working days of leave, 120 minutes at the doctor's.
-                    Dim statistic As New clsStatisticData
-                    Call New clsDataConnector().LoadAbsenceAppointments(statistic, monday, monday.AddDays(6), New clsHoliday, New clsPersonalAccountsData)
-                    Assert.Equal("-2d 0h 0m", statistic.GetStatisticData("Anna", "0815", "1", "Urlaub"))
-                    Assert.Equal("-0d 0h 120m", statistic.GetStatisticData("Ben", "0816", "2", "Arzt"))
-
-                    conn.DeleteAbsenceAppointment(CType(doctor.entryid, Integer))
-                    Dim rows As DataRow() = CalendarRows(monday, monday.AddDays(6), False)
-                    Assert.Equal({"Urlaub (Anna)"}, rows.Select(Function(r) r(0).ToString()))
-                    Assert.Equal({monday.ToString(), monday.AddDays(2).ToString(), "True", "Ostsee", leave.entryid, "-16711936"},
-                                 {rows(0)(1), rows(0)(2), rows(0)(3), rows(0)(15), rows(0)(13), rows(0)(9)}.Select(Function(v) v.ToString()))
-                    ' The next week shows nothing.
-                    Assert.Empty(CalendarRows(monday.AddDays(7), monday.AddDays(13), False))
-                End Sub)
-            Assert.Empty(reports.Select(AddressOf HostFixture.TextOf))
-        End Using
+    ''' <summary>Double-clicks the middle of what the calendar draws in the colour, as the mouse does.</summary>
+    Private Shared Sub DoubleClickBar(calendar As ucAbsenceCalendar, back As Drawing.Color)
+        Dim view As Control = calendar.ctrlTimelineView
+        Dim picture As New Drawing.Bitmap(view.Width, view.Height)
+        view.DrawToBitmap(picture, New Drawing.Rectangle(0, 0, view.Width, view.Height))
+        Dim points = (From x In Enumerable.Range(0, view.Width) From y In Enumerable.Range(0, view.Height) Where picture.GetPixel(x, y).ToArgb() = back.ToArgb() Select New Drawing.Point(x, y)).ToArray()
+        GetType(Control).GetMethod("OnMouseDoubleClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(view,
+            {New MouseEventArgs(MouseButtons.Left, 2, CInt(points.Average(Function(p) p.X)), CInt(points.Average(Function(p) p.Y)), 0)})
     End Sub
 
     <Fact>
-    Public Sub AnApprovedRequestsAppointmentActionOnTheDatabaseWritesAWorkflowRow()
+    Public Sub AbsencesOnTheDatabaseAreMadeChangedAndDeletedInTheCalendarAndCountedInTheStatistic()
         Using session As New HostFixture("14.0.0.0")
-            UseNewDatabase(clsSqlServerTester.enuModul.garnovexAbsence)
-            modSettings.DataStorage_garnovexAbsence = "SQL"
-            ' The appointment action of the kind "Urlaub": calendar "MS-SQL Server", shown anonymous.
-            Dim actionList As New clsApptAction ' creates the empty action file and its setting
-            Dim actions As New DataSet
-            actions.ReadXml(modSettings.AppointmentActionFile, XmlReadMode.ReadSchema)
-            actions.Tables("AppointmentAction").Rows.Add("20240301120000", "1", "Urlaub", "MS-SQL Server", "MS-SQL Server", "MS-SQL Server", False, True)
-            actions.WriteXml(modSettings.AppointmentActionFile, XmlWriteMode.WriteSchema)
-            Dim request As New clsWorkflow With {.AntragstellerName = "Anna", .AntragstellerPersNr = "0815", .AntragsartID = "1", .AntragsartText = "Urlaub",
-                .DatumVon = New Date(2024, 3, 4), .DatumBis = New Date(2024, 3, 5), .ZeitAngegeben = False, .Bemerkung = "genehmigt"}
+            UseDatabaseForAbsences()
+            ' Monday of this week (of the next, should this week begin in the last year): the calendar shows it.
+            Dim monday As Date = Date.Today.AddDays(-((CInt(Date.Today.DayOfWeek) + 6) Mod 7))
+            If monday.Year < Date.Today.Year Then monday = monday.AddDays(7)
+            Dim calendar As ucAbsenceCalendar = OpenCalendar(session)
 
-            Dim rows As DataRow() = Nothing
-            Dim reports As List(Of Form) = HostFixture.Run(
-                Sub()
-                    CreateAppointmentOnApproval(request, session.Addin.objLang)
-                    rows = CalendarRows(New Date(2024, 3, 4), New Date(2024, 3, 10), True)
+            ' New: Monday and Tuesday.
+            Dim reports As List(Of Form) = HostFixture.Run(AddressOf calendar.mnuNewAbsence.PerformClick,
+                Sub(f)
+                    With DirectCast(f, frmAbsence_NewAbsence)
+                        .cboMitarbeiter.SelectedValue = 1
+                        .cboAbwesenheit.SelectedIndex = 0
+                        .dtmVon.DateTime = monday
+                        .dtmBis.DateTime = monday.AddDays(1)
+                        .txtBemerkung.Text = "Ostsee"
+                        .btnSpeichern.PerformClick()
+                    End With
                 End Sub)
+            Assert.Empty(reports.Skip(1).Select(AddressOf HostFixture.TextOf))
+            Dim bar As DataRow = Bars(calendar).Single()
+            Assert.Equal({"Urlaub (Meier, Anna)", monday, monday.AddDays(2), True, "1", "garnovexAbsence"},
+                         {bar("ApptSubject"), bar("ApptStart"), bar("ApptEnd"), bar("ApptAllDay"), bar("ApptEntryID"), bar("ApptStoreID")})
 
-            Assert.Empty(reports.Select(AddressOf HostFixture.TextOf))
-            Dim row As DataRow = rows.Single()
-            Assert.Equal({session.Addin.objLang.garnovexWorkflow.TXT0127 & " (Anna)", New Date(2024, 3, 4).ToString(), New Date(2024, 3, 6).ToString(), "True", "Anonym", "garnovexWorkflow", "genehmigt"},
-                         {row(0), row(1), row(2), row(3), row(7), row(14), row(15)}.Select(Function(v) v.ToString()))
-            Assert.Empty(CalendarRows(New Date(2024, 3, 4), New Date(2024, 3, 10), False))
+            ' Changed in the same run: Monday only.
+            reports = HostFixture.Run(Sub() DoubleClickBar(calendar, Drawing.Color.LightGreen),
+                Sub(f)
+                    With DirectCast(f, frmAbsence_NewAbsence)
+                        .dtmBis.DateTime = monday
+                        .btnSpeichern.PerformClick()
+                    End With
+                End Sub)
+            Assert.Empty(reports.Skip(1).Select(AddressOf HostFixture.TextOf))
+
+            ' Opened again, the calendar reads it from the table; the statistic counts one working day of holiday.
+            calendar = OpenCalendar(session)
+            bar = Bars(calendar).Single()
+            Assert.Equal({"Urlaub (Meier, Anna)", monday, monday.AddDays(1), "2", "Ostsee"}, {bar("ApptSubject"), bar("ApptStart"), bar("ApptEnd"), bar("ApptEntryID"), bar("ApptNote")})
+            Assert.Empty(HostFixture.Run(AddressOf calendar.mnuStatistic.PerformClick).Select(AddressOf HostFixture.TextOf))
+            Dim statistic As ucAbsenceStatistic = HostFixture.All(session.Pane()).OfType(Of ucAbsenceStatistic)().Single()
+            Assert.Equal({"Meier, Anna (1001)", "-1d 0h 0m"}, {statistic.grdStatistic.Rows(0).Cells(0).Value, statistic.grdStatistic.Rows(0).Cells(5).Value})
+
+            ' Back to the calendar, deleted.
+            statistic.mnuCalendar.PerformClick()
+            reports = HostFixture.Run(Sub() DoubleClickBar(calendar, Drawing.Color.LightGreen), Sub(f) DirectCast(f, frmAbsence_NewAbsence).btnLöschen.PerformClick())
+            Assert.Empty(reports.Skip(1).Select(AddressOf HostFixture.TextOf))
+            Assert.Empty(Bars(calendar))
+            Assert.Empty(Bars(OpenCalendar(session)))
+        End Using
+    End Sub
+
+    <Theory>
+    <InlineData(False)>
+    <InlineData(True)>
+    Public Sub AnApprovedRequestsAppointmentActionOnTheDatabaseWritesAWorkflowRowThatTheCalendarShowsWhenItShowsWorkflowAppointments(workflowShown As Boolean)
+        Using session As New HostFixture("14.0.0.0")
+            UseDatabaseForAbsences()
+            ShowAndProcessGarnovexWorkflowAppointments = workflowShown
+            ' The appointment action of the kind of request "Urlaub": calendar "MS-SQL Server", anonymous.
+            Dim actionList As New clsApptAction ' makes the empty action file and its setting
+            Dim actions As New DataSet
+            actions.ReadXml(AppointmentActionFile, XmlReadMode.ReadSchema)
+            actions.Tables("AppointmentAction").Rows.Add("20240301120000", "1", "Urlaub", "MS-SQL Server", "MS-SQL Server", "MS-SQL Server", False, True)
+            actions.WriteXml(AppointmentActionFile, XmlWriteMode.WriteSchema)
+            Dim request As New clsWorkflow With {.AntragstellerName = "Meier, Anna", .AntragstellerPersNr = "1001", .AntragsartID = "1", .AntragsartText = "Urlaub",
+                .DatumVon = Date.Today, .DatumBis = Date.Today.AddDays(1), .ZeitAngegeben = False, .Bemerkung = "genehmigt"}
+
+            ' What the final approval runs for the request's kind.
+            Assert.Empty(HostFixture.Run(Sub() CreateAppointmentOnApproval(request, session.Addin.objLang)).Select(AddressOf HostFixture.TextOf))
+
+            Dim shown As DataRow() = Bars(OpenCalendar(session))
+            If workflowShown Then
+                Dim bar As DataRow = shown.Single()
+                Assert.Equal({session.Addin.objLang.garnovexWorkflow.TXT0127 & " (Meier, Anna)", Date.Today, Date.Today.AddDays(2), True, 1, "Anonym", "1", "garnovexWorkflow", "genehmigt"},
+                             {bar("ApptSubject"), bar("ApptStart"), bar("ApptEnd"), bar("ApptAllDay"), bar("ApptPersID"), bar("ApptAbsenceID"), bar("ApptEntryID"), bar("ApptStoreID"), bar("ApptNote")})
+            Else
+                Assert.Empty(shown)
+            End If
         End Using
     End Sub
 
