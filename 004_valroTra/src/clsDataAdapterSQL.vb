@@ -817,12 +817,12 @@ Public Class clsDataAdapterSQL
                 dt = New DataTable
                 da.Fill(dt)
                 For Each dr In dt.Rows
-                    ' Nine slots, indexes 0 to 8, fill the first nine statistic columns in order:
+                    ' Ten slots, indexes 0 to 9, fill the ten statistic columns in order:
                     ' Date, Time, Diff, Resource1, Resource2_1, Resource2_2, Resource3_1,
-                    ' Resource3_2, Description1.
-                    Dim drResult(8) As Object
+                    ' Resource3_2, Description1, Description2.
+                    Dim drResult(9) As Object
                     ' The procedure's columns are read by position: 0 is the start, 1 is the end,
-                    ' and 2 to 7 are copied unchanged, so its column order has to match. A NULL
+                    ' and 2 to 8 are copied unchanged, so its column order has to match. A NULL
                     ' start or end makes CDate throw, and the whole call returns Nothing.
                     drResult(0) = FormatDateTime(CDate(dr(0)), DateFormat.ShortDate)
                     ' Only clock times are shown, in 24-hour form. An entry from 22:00 to 01:00
@@ -838,6 +838,7 @@ Public Class clsDataAdapterSQL
                     drResult(6) = dr(5)
                     drResult(7) = dr(6)
                     drResult(8) = dr(7)
+                    drResult(9) = dr(8)
                     dtResult.Rows.Add(drResult)
                 Next
                 'Binding Source
@@ -888,7 +889,7 @@ Public Class clsDataAdapterSQL
                 dt = New DataTable
                 da.Fill(dt)
                 For Each dr In dt.Rows
-                    Dim drResult(8) As Object
+                    Dim drResult(9) As Object
                     ' Same positional reading as in GetStatistic_by_Date. A NULL start or end
                     ' makes CDate throw, and the call returns Nothing.
                     drResult(0) = FormatDateTime(CDate(dr(0)), DateFormat.ShortDate)
@@ -900,6 +901,7 @@ Public Class clsDataAdapterSQL
                     drResult(6) = dr(5)
                     drResult(7) = dr(6)
                     drResult(8) = dr(7)
+                    drResult(9) = dr(8)
                     dtResult.Rows.Add(drResult)
                 Next
                 'Binding Source

@@ -662,11 +662,11 @@ Public Class clsDataAdapterXML
             dr = dtSource.Select("Resource1 = '" & Replace(Resource1, "'", "''") & "'", "DueStartDateTime DESC")
             If (dr IsNot Nothing) AndAlso (dr.Length > 0) Then
 
-                ' Only 20, 50 and 200 limit the list, capped at the rows found: 50 requested with
+                ' The menu's counts limit the list, capped at the rows found: 50 requested with
                 ' 12 rows gives 12. Any other value, including 0, returns every row.
                 Select Case intCounts
 
-                    Case 20, 50, 200
+                    Case 20, 50, 200, 500
                         ' take only passed number
                         If intCounts > dr.Length Then intCounts = dr.Length
                     Case Else
@@ -759,7 +759,7 @@ Public Class clsDataAdapterXML
                     ' A row in range with an empty end time cannot be cast to Date. The exception
                     ' ends the loop and the method returns Nothing.
                     For Each dr In drRows
-                        values = New Object(8) {}
+                        values = New Object(9) {}
                         ' The date is formatted as a short date in the current culture and stored
                         ' as text.
                         values(0) = FormatDateTime(CType(dr(1), Date), DateFormat.ShortDate)
@@ -776,6 +776,7 @@ Public Class clsDataAdapterXML
                         values(6) = dr(6)
                         values(7) = dr(7)
                         values(8) = dr(8)
+                        values(9) = dr(9)
 
                         dt.Rows.Add(values)
                     Next
@@ -816,7 +817,7 @@ Public Class clsDataAdapterXML
             If Not drRows Is Nothing Then
                 If drRows.Length > 0 Then
                     For Each dr In drRows
-                        values = New Object(8) {}
+                        values = New Object(9) {}
                         values(0) = FormatDateTime(CType(dr(1), Date), DateFormat.ShortDate)
                         values(1) = Format(CType(dr(1), Date), "HH:mm") & " - " & Format(CType(dr(2), Date), "HH:mm")
                         values(2) = DateDiff(DateInterval.Minute, CType(dr(1), Date), CType(dr(2), Date))
@@ -827,6 +828,7 @@ Public Class clsDataAdapterXML
                         values(6) = dr(6)
                         values(7) = dr(7)
                         values(8) = dr(8)
+                        values(9) = dr(9)
 
                         dt.Rows.Add(values)
                     Next

@@ -185,6 +185,16 @@ Public Class ucTimeCatcherTimes
 
     End Sub
 
+    ''' <summary>
+    ''' Mono's box keeps its text when the item picked is the one selected already (as after a text
+    ''' that is no item was written back), so the picked item's text is set before the change
+    ''' handlers read it.
+    ''' </summary>
+    Private Sub cboResource_SelectionChangeCommitted(sender As Object, e As EventArgs) Handles cboResource1.SelectionChangeCommitted, cboResource2_1.SelectionChangeCommitted, cboResource2_2.SelectionChangeCommitted, cboResource3_1.SelectionChangeCommitted, cboResource3_2.SelectionChangeCommitted
+        Dim cbo As ComboBox = CType(sender, ComboBox)
+        cbo.Text = cbo.GetItemText(cbo.SelectedItem)
+    End Sub
+
     Private Sub cboResource2_1_KeyUp(sender As Object, e As KeyEventArgs) Handles cboResource2_1.KeyUp
         If e.KeyCode = Keys.Enter Then SetFocusOnNextControl(cboResource2_1.TabIndex)
     End Sub
@@ -261,6 +271,8 @@ Public Class ucTimeCatcherTimes
                 If EndTime = "00:00" Then EndTime = "24:00"
 
                 grdTimes.Rows(e.RowIndex).Cells(3).Value = StartTime & " - " & EndTime & "  "
+                ' .NET sizes the AllCells column again for the new value; Mono's grid must be told.
+                grdTimes.AutoResizeColumn(3)
             End If
         Catch ex As Exception
             HandleExeption(ex)
@@ -355,6 +367,19 @@ Public Class ucTimeCatcherTimes
             lblStart.Text = myParent.Lang.garnovexTimeCatcher.TXT0080
             lblEnd.Text = myParent.Lang.garnovexTimeCatcher.TXT0081
 
+            SetColumnVisibility()
+
+        Catch ex As Exception
+            HandleExeption(ex)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Runs for every new DataSource of the grid as well: Mono's grid builds new columns each
+    ''' time, where .NET keeps the settings of the columns it binds again.
+    ''' </summary>
+    Private Sub SetColumnVisibility() Handles grdTimes.DataSourceChanged
+        Try
             If grdTimes.DataSource IsNot Nothing Then
                 ' Columns 0 to 2 are hidden but must remain, since they hold the ID and the raw
                 ' dates used by copy, delete and the display column. Mono throws for a width below
@@ -876,10 +901,10 @@ Public Class ucTimeCatcherTimes
                 NextStartDateTime = DateTime.Now
             End If
 
-            ' The proposed start is used only when its day of month equals today's. Otherwise the
-            ' date falls back to today and the start is left empty. The end time always defaults
-            ' to now.
-            If NextStartDateTime.Day = DateTime.Now.Day Then
+            ' The proposed start is used only when it lies on today's date. Otherwise the date
+            ' falls back to today and the start is left empty. The end time always defaults to
+            ' now.
+            If NextStartDateTime.Date = DateTime.Now.Date Then
                 ' Passing the formatted date through DateAutoformat gives the same form as a date
                 ' typed by the user.
                 txtDate.Text = DateAutoformat(FormatDateTime(NextStartDateTime, DateFormat.ShortDate))
