@@ -104,7 +104,7 @@ Public Class SqlServerTests
                     adapter = New clsDataAdapterSQL
                     adapter.SaveTime(day.AddHours(8), day.AddHours(10), "Anna", "Kunde A", "Projekt 1", "Berlin", "Raum 1", "Analyse", "Notiz")
                     adapter.SaveTime(day.AddHours(10), day.AddHours(11.5), "Anna", "Kunde B", "Projekt 2", "Bonn", "Raum 2", "Bau", Nothing)
-                    adapter.SaveTime(day.AddHours(9), day.AddHours(11), "Ben", "Kunde A", "Projekt 3", "Berlin", "Raum 3", "Test", "")
+                    adapter.SaveTime(day.AddHours(9), day.AddHours(11), "Ben", "Kunde A", "Projekt 3", "Berlin", "Raum 3", "Test", "Notiz B")
 
                     ' Last N: newest first, at most N.
                     Assert.Equal({"Kunde B", "Kunde A"}, Column(adapter.GetTimes("Anna", 20), "Resource2_1"))
@@ -135,7 +135,7 @@ Public Class SqlServerTests
                     Assert.Equal({"90", "120", "120", "120"}, Column(adapter.GetStatistic_by_Date(day, day.AddDays(1)), "Diff"))
                     Dim ben As BindingSource = adapter.GetStatistic_by_Date_and_Res1(day, day.AddDays(1), "Ben")
                     Assert.Equal({"09:00 - 11:00"}, Column(ben, "Time"))
-                    Assert.Equal({"Test"}, Column(ben, "Description1"))
+                    Assert.Equal({"Test", "Notiz B"}, {Column(ben, "Description1")(0), Column(ben, "Description2")(0)})
                 End Sub)
             Assert.Empty(reports.Select(AddressOf HostFixture.TextOf))
         End Using
