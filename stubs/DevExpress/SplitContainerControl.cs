@@ -46,8 +46,8 @@ namespace DevExpress.XtraEditors
         public event EventHandler<SplitGroupPanelCollapsingEventArgs> SplitGroupPanelCollapsing;
 
         public bool Horizontal { get { return _horizontal; } set { _horizontal = value; PerformLayout(); Invalidate(); } }
-        public SplitPanelVisibility PanelVisibility { get { return _visibility; } set { _visibility = value; PerformLayout(); Invalidate(); } }
-        public int SplitterPosition { get { return _position; } set { _position = value; PerformLayout(); Invalidate(); } }
+        public SplitPanelVisibility PanelVisibility { get { return _visibility; } set { _visibility = value; Arrange(); PerformLayout(); Invalidate(); } }
+        public int SplitterPosition { get { return _position; } set { _position = value; Arrange(); PerformLayout(); Invalidate(); } }
 
         public override Color BackColor
         {
@@ -76,8 +76,8 @@ namespace DevExpress.XtraEditors
             base.OnLayout(levent);
         }
 
-        /// <summary>The panels follow a new size at once, also while layout is suspended (as in InitializeComponent), so that the
-        /// controls placed in them afterwards are anchored to the panel's real size.</summary>
+        /// <summary>The panels follow a new size (as a new position or visibility) at once, also while layout is suspended (as in
+        /// InitializeComponent), so that the controls placed in them afterwards are anchored to the panel's real size.</summary>
         protected override void OnSizeChanged(EventArgs e)
         {
             Arrange();

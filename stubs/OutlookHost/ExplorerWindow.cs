@@ -98,8 +98,11 @@ namespace OutlookHost
 
         private void FolderAdded(Outlook.MAPIFolder folder)
         {
+            // Refilling the tree selects nodes by itself; the explorer stays in its folder.
+            folders.AfterSelect -= FolderChosen;
             FillFolders();
             ShowFolder();
+            folders.AfterSelect += FolderChosen;
         }
 
         private IEnumerable<TreeNode> AllNodes(TreeNodeCollection nodes)

@@ -206,6 +206,7 @@ Public Class AbsenceTests
 
             Dim statistic As ucAbsenceStatistic = OpenStatistic(session)
             Assert.Equal(New Date(Date.Today.Year, 1, 1) & " - " & New Date(Date.Today.Year, 12, 31), statistic.lblStatisticPeriod.Text)
+            Assert.InRange(statistic.grdStatistic.Right, statistic.grdStatistic.Width, statistic.ctrlSplitManagement.Panel2.ClientSize.Width)
             ' Name, working days, daily time, annual holiday, remaining holiday, taken, remaining total, then the kinds.
             Assert.Equal({"Meier, Anna (1001)", "Mo,Di,Mi,Do,Fr", "+8h 0m", "+30d 0h 0m", "+0d 0h 0m", "-4d 0h 0m", "+26d 0h 0m", "-4d 0h 0m"}, Row(statistic, 0).Take(8))
             Assert.Equal("-0d 4h 0m", Row(statistic, 1)(12))
@@ -345,6 +346,11 @@ Public Class AbsenceTests
         Using session As New HostFixture("14.0.0.0")
             SetUp(session)
             Dim publicCalendar As Outlook.MAPIFolder = session.Host.Application.Session.GetDefaultFolder(Outlook.OlDefaultFolders.olPublicFoldersAllPublicFolders).Folders.Add("Abwesenheiten", Outlook.OlDefaultFolders.olFolderCalendar)
+            Dim contact As Outlook.ContactItem = CType(session.Host.Application.CreateItem(Outlook.OlItemType.olContactItem), Outlook.ContactItem)
+            contact.FirstName = "Personal"
+            contact.LastName = "Abteilung"
+            contact.Email1Address = "personal@example.org"
+            contact.Save()
             Dim calendar As ucAbsenceCalendar = OpenCalendar(session)
             Dim lang As clsLanguages = session.Addin.objLang
             Dim messages As New List(Of Form)
@@ -383,6 +389,17 @@ Public Class AbsenceTests
                                                                               k.btnSpeichern.PerformClick()
                                                                           End Sub)
 
+            Dim privateCalendar As Func(Of Form, Boolean) =
+                Function(f) Fill(Of frmAbsence_AbsenceDesignAndConfig)(f, Sub(k)
+                                                                              messages.AddRange(Answer(Sub() k.cboKalender.SelectedItem = lang.garnovexAbsence.TXT0011,
+                                                                                  Function(book) Fill(Of Form)(book, Sub(addresses)
+                                                                                                                         Dim entries As ListBox = HostFixture.All(addresses).OfType(Of ListBox)().Single()
+                                                                                                                         entries.SelectedIndex = entries.Items.Cast(Of Object)().ToList().FindIndex(Function(e) e.ToString().Contains("personal@example.org"))
+                                                                                                                         Press(addresses, "OK")
+                                                                                                                     End Sub)))
+                                                                              k.btnSpeichern.PerformClick()
+                                                                          End Sub)
+
             messages.AddRange(Answer(Sub() calendar.mnuConfig.PerformClick(),
                 Function(f) Fill(Of frmAbsence_Config)(f, Sub(c)
                                                               c.tabConfig.SelectedTab = c.pagPersonnel
@@ -396,6 +413,9 @@ Public Class AbsenceTests
                                                                            c.grdAbwesenheitenDefinition.Columns.Cast(Of DataGridViewColumn)().Where(Function(col) col.Visible AndAlso col.Width > 50).Select(Function(col) col.HeaderText))
                                                               c.grdAbwesenheitenDefinition.Rows(5).Selected = True
                                                               messages.AddRange(Answer(Sub() c.btnAbsenceEdit.PerformClick(), kind))
+                                                              ' Sonderurlaub goes to the calendar of a person chosen in the address book.
+                                                              c.grdAbwesenheitenDefinition.Rows(1).Selected = True
+                                                              messages.AddRange(Answer(Sub() c.btnAbsenceEdit.PerformClick(), privateCalendar))
                                                               c.tabConfig.SelectedTab = c.pagGeneral
                                                               c.udOnStartViewPersons.Value = 2
                                                               c.udOnStartViewDaysBeforeToday.Value = 3
@@ -412,6 +432,9 @@ Public Class AbsenceTests
             Dim sick As DataRow = New clsAbsenceDesignAndConfig().GetAbsenceList().Select("AbsenceID = '6'").Single()
             Assert.Equal({GetFolderFullPath(publicCalendar), publicCalendar.EntryID, True, Color.Orange.ToArgb(), 3},
                          {sick("CalendarPath"), sick("CalendarEntryID"), sick("ForCalc"), sick("Backcolor"), sick("Borderwidth")})
+            Dim teamCalendar As Outlook.MAPIFolder = session.Host.Application.Session.GetSharedDefaultFolder(session.Host.Application.Session.CreateRecipient("personal@example.org"), Outlook.OlDefaultFolders.olFolderCalendar)
+            Assert.Equal(teamCalendar.EntryID, New clsAbsenceDesignAndConfig().GetEntryID("2", "Sonderurlaub"))
+            Assert.Same(calendar, HostFixture.All(session.Pane()).OfType(Of ucAbsenceCalendar)().Single())
             Assert.Equal({2, 3, 5}, {OnStartViewPersons, OnStartViewDaysBeforeToday, DaysToScroll})
             Assert.True(SaturdayIsWorkDay)
 
