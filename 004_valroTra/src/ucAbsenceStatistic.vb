@@ -137,11 +137,12 @@ Friend Class ucAbsenceStatistic
                 dlgResult = MessageBox.Show(objLang.garnovexAbsence.TXT0094, strMessagesBoxCaption, MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button2)
                 If dlgResult = Windows.Forms.DialogResult.Yes Then
                     ' Kill removes the archive file at once, and the view then falls back to the
-                    ' current period.
+                    ' current period and its accounts.
                     Kill(_activefile)
                     _accounts = New clsAccounts
                     _accounts.FillList(lbxAccounts)
                     _iscurrent = True
+                    _personalaccounts = clsPersonalAccountsData.LoadData(PersonalAccountsDataFile)
                     _startdate = _accounts.GetStartDate
                     _enddate = _accounts.GetEndDate
                     lblStatisticPeriod.Text = _startdate & " - " & _enddate

@@ -267,6 +267,11 @@ Public Class AbsenceTests
             Assert.False(File.Exists(archive))
             Assert.Single(statistic.lbxAccounts.Items)
             Assert.Equal(New Date(year, 1, 1) & " - " & New Date(year, 12, 31), statistic.lblStatisticPeriod.Text)
+            ' The current accounts show again, and an edit goes to them.
+            Assert.Equal("+32d 0h 0m", Row(statistic, 0)(4))
+            Answer(Sub() EditCell(statistic, 0, 4, "+7d"))
+            Assert.False(File.Exists(archive))
+            Assert.Equal("+7d 0h 0m", clsPersonalAccountsData.LoadData(PersonalAccountsDataFile).PersonalAccountsData.Single(Function(a) a.PersName = Meier).RemainingHoliday)
         End Using
     End Sub
 
