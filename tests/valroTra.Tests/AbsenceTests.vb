@@ -426,13 +426,15 @@ Public Class AbsenceTests
                                                               c.udOnStartViewDaysBeforeToday.Value = 3
                                                               c.udDaysToScroll.Value = 5
                                                               c.chkSaturdayIsNotWorkDay.Checked = False
+                                                              ' The persons sorted by name (a click on the column header) are kept in that order.
+                                                              c.grdPersonal.Sort(c.grdPersonal.Columns(1), System.ComponentModel.ListSortDirection.Ascending)
                                                               c.btnSpeichern.PerformClick()
                                                           End Sub)))
             Assert.Equal({lang.garnovexAbsence.TXT0121, lang.garnovexAbsence.TXT0120}, messages.Select(AddressOf MessageOf))
 
             Dim persons As New DataSet
             persons.ReadXml(PersonalListFile, XmlReadMode.ReadSchema)
-            Assert.Equal({"Meier, Anna|1001|Vertrieb|Nord|True", "Schulz, Bernd|1002|Technik||True", "Neu, Nina|2001|Technik|Süd|True"},
+            Assert.Equal({"Meier, Anna|1001|Vertrieb|Nord|True", "Neu, Nina|2001|Technik|Süd|True", "Schulz, Bernd|1002|Technik||True"},
                          persons.Tables("PersonalList").Rows.Cast(Of DataRow)().Select(Function(r) String.Join("|", r.ItemArray.Skip(1))))
             Dim sick As DataRow = New clsAbsenceDesignAndConfig().GetAbsenceList().Select("AbsenceID = '6'").Single()
             Assert.Equal({GetFolderFullPath(publicCalendar), publicCalendar.EntryID, True, Color.Orange.ToArgb(), 3},
@@ -445,11 +447,24 @@ Public Class AbsenceTests
 
             ' The views follow: a refresh shows the new person with two rows a page, the view opened again starts three days ago.
             calendar.mnuRefresh.PerformClick()
-            Assert.Equal({"Meier, Anna (1001)", "Schulz, Bernd (1002)", "Neu, Nina (2001)"}, Resources(calendar))
+            Assert.Equal({"Meier, Anna (1001)", "Neu, Nina (2001)", "Schulz, Bernd (1002)"}, Resources(calendar))
             Assert.Equal(2, calendar.ctrlTimelineView.TimelineView.ResourcesPerPage)
             Assert.Equal(Date.Today.AddDays(-3), OpenCalendar(session).ctrlTimelineView.Start)
             AddAbsence("Neu, Nina", "2001", "6", "Krankheit", Date.Today, Date.Today)
             Assert.Equal("Krankheit (Neu, Nina)", publicCalendar.Items.Cast(Of Outlook.AppointmentItem)().Single().Subject)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AKindTakenOutOfTheKindsFileLeavesTheOthersInTheViews()
+        Using session As New HostFixture("14.0.0.0")
+            SetUp(session)
+            AddAbsence(Meier, "1001", "1", "Urlaub", Date.Today, Date.Today)
+            File.WriteAllLines(KindsOfAbsenceFile, File.ReadAllLines(KindsOfAbsenceFile).Where(Function(l) Not l.StartsWith("2|")))
+
+            Dim calendar As ucAbsenceCalendar = OpenCalendar(session)
+            Assert.Equal("Urlaub (Meier, Anna)", Bars(calendar).Single()("ApptSubject"))
+            Assert.Equal({"1", "3", "4", "5", "6"}, New clsAbsenceDesignAndConfig().GetAbsenceList().Rows.Cast(Of DataRow)().Select(Function(r) r("AbsenceID")))
         End Using
     End Sub
 
