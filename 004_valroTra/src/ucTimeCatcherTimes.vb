@@ -918,6 +918,11 @@ Public Class ucTimeCatcherTimes
             cboResource2_2.Text = Nothing
             cboResource3_1.Text = Nothing
             cboResource3_2.Text = Nothing
+            ' Mono moves a bound list to its first item when its selection is cleared (.NET leaves
+            ' the position alone, FormattingEnabled being set); cleared once more, the boxes stay empty.
+            For Each cbo As ComboBox In {cboResource2_1, cboResource2_2, cboResource3_1, cboResource3_2}
+                cbo.Text = Nothing
+            Next
             txtDescription1.Text = Nothing
             txtDescription2.Text = Nothing
             txtDate.Focus()

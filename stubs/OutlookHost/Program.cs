@@ -26,6 +26,8 @@ namespace OutlookHost
                 }
             }
 
+            // Windows gives every user profile its local application data folder; Mono names one (~/.local/share) without making it.
+            System.IO.Directory.CreateDirectory(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData));
             Application.EnableVisualStyles();
             AddinHost host = new AddinHost(new Outlook.Application { Version = version });
             ExplorerWindow window = new ExplorerWindow(host);

@@ -98,6 +98,7 @@ Public Class TimeCatcherTests
     <Fact>
     Public Sub RecordATimeSavesItByTheMenuAndASelectedRowIsLoadedAndUpdated()
         Using session As New HostFixture("14.0.0.0")
+            Seed("Bob", Date.Today.AddHours(8), Date.Today.AddHours(9))
             Dim times As ucTimeCatcherTimes = Open(session).ucTimeCatcherTimes
             Dim own As String = GetNameForOwnTimes()
             Dim day As Date = Date.Today.AddDays(-1)
@@ -110,7 +111,7 @@ Public Class TimeCatcherTests
             Type(times.txtDescription2, "Phase 1")
             Assert.Empty(Click(times.mnuSave))
 
-            Dim row As DataRow = StoredTimes().Single()
+            Dim row As DataRow = StoredTimes().Last()
             Assert.Equal({own, "Alpha", "Design", "CC100", "CC-A", "Plans", "Phase 1"}, {3, 4, 5, 6, 7, 8, 9}.Select(Function(i) row(i).ToString()))
             Assert.Equal(day.AddHours(8), CDate(row("DueStartDateTime")))
             Assert.Equal(day.AddHours(12.5), CDate(row("DueEndDateTime")))
@@ -124,9 +125,11 @@ Public Class TimeCatcherTests
             Type(times.txtEndTime, "0")
             Assert.Empty(Click(times.mnuSave))
 
-            row = StoredTimes().Single()
+            row = StoredTimes().Last()
             Assert.Equal(day.AddDays(1), CDate(row("DueEndDateTime")))
             Assert.Equal({Format(day, "ddd dd.MM") & "   08:00 - 24:00|Alpha|Design|CC100|CC-A|Plans|Phase 1"}, Shown(times.grdTimes))
+            ' The fields are empty again for the next time.
+            Assert.Equal({"", "", "", "", "", ""}, {times.cboResource2_1, times.cboResource2_2, times.cboResource3_1, times.cboResource3_2, times.txtDescription1, times.txtDescription2}.Select(Function(c) c.Text))
         End Using
     End Sub
 
@@ -428,7 +431,7 @@ Public Class TimeCatcherTests
                 Dim file As String = Path.Combine(HostFixture.DataFolder, "garnovexTimeCatcher_Export." & item.Text.ToLower())
                 Assert.True(IO.File.Exists(file), item.Text & " " & String.Join(" / ", opened.Select(AddressOf HostFixture.TextOf)))
                 If item.Text <> "BMP" AndAlso item.Text <> "XLSX" Then Assert.Contains("3h 30m", IO.File.ReadAllText(file))
-                ' Then the folder is handed to the desktop's opener (Mono: xdg-open); without one the error report says so.
+                ' Then the folder is opened with Process.Start, for which Mono starts no program: the error report says so.
                 Assert.All(opened, Sub(report) Assert.Contains("at System.Diagnostics.Process.Start (System.String fileName)", HostFixture.TextOf(report)))
             Next
             ' A second export does not overwrite the first.
