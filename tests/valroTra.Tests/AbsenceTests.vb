@@ -63,7 +63,8 @@ Public Class AbsenceTests
 
             Answer(Sub() calendar.mnuGoToDate.PerformClick(),
                    Function(f) Fill(Of frmDateSelector)(f, Sub(d)
-                                                                ClickDay(d.Calendar, day)
+                                                                d.Calendar.DateTime = day
+                                                                HostFixture.ClickDay(d.Calendar, day)
                                                                 d.btnOK.PerformClick()
                                                             End Sub))
             Assert.Equal(day.AddDays(-7), calendar.ctrlTimelineView.Start)
@@ -243,7 +244,7 @@ Public Class AbsenceTests
 
             ' The current period cannot be deleted.
             Dim refused As List(Of Form) = Answer(Sub() statistic.mnuAbschlussLöschen.PerformClick())
-            Assert.Equal(session.Addin.objLang.garnovexAbsence.TXT0093, MessageOf(refused.Single()))
+            Assert.Equal(session.Addin.objLang.garnovexAbsence.TXT0093, HostFixture.MessageOf(refused.Single()))
 
             Dim dialogs As List(Of Form) = Answer(Sub() statistic.mnuFinalize.PerformClick(), Function(f) Press(f, "Yes"))
             Assert.Empty(dialogs.Select(AddressOf HostFixture.TextOf))
@@ -430,7 +431,7 @@ Public Class AbsenceTests
                                                               c.grdPersonal.Sort(c.grdPersonal.Columns(1), System.ComponentModel.ListSortDirection.Ascending)
                                                               c.btnSpeichern.PerformClick()
                                                           End Sub)))
-            Assert.Equal({lang.garnovexAbsence.TXT0121, lang.garnovexAbsence.TXT0120}, messages.Select(AddressOf MessageOf))
+            Assert.Equal({lang.garnovexAbsence.TXT0121, lang.garnovexAbsence.TXT0120}, messages.Select(AddressOf HostFixture.MessageOf))
 
             Dim persons As New DataSet
             persons.ReadXml(PersonalListFile, XmlReadMode.ReadSchema)
@@ -477,7 +478,7 @@ Public Class AbsenceTests
             File.Move(holidays, holidays & ".bak")
 
             Dim notices As List(Of Form) = session.Click(session.Addin.btnAbsence2)
-            Assert.Equal(session.Addin.objLang.General.TXT0031.Replace("1%", "garnovexAbsence"), MessageOf(notices.Single()))
+            Assert.Equal(session.Addin.objLang.General.TXT0031.Replace("1%", "garnovexAbsence"), HostFixture.MessageOf(notices.Single()))
             Assert.Null(session.Pane())
 
             File.Move(holidays & ".bak", holidays)
@@ -725,16 +726,6 @@ Public Class AbsenceTests
         Mouse(calendar.ctrlTimelineView, "OnMouseDoubleClick", New Point(CInt(points.Average(Function(p) p.X)), CInt(points.Average(Function(p) p.Y))), 2)
     End Sub
 
-    ''' <summary>A click on the day of a month calendar.</summary>
-    Private Shared Sub ClickDay(navigator As DevExpress.XtraScheduler.DateNavigator, day As Date)
-        navigator.DateTime = day
-        Dim p As Point = (From x In Enumerable.Range(0, navigator.Width) From y In Enumerable.Range(0, navigator.Height)
-                          Let hit = navigator.GetHitInfo(New MouseEventArgs(MouseButtons.Left, 1, x, y, 0))
-                          Where hit.HitObject IsNot Nothing AndAlso hit.HitDate = day Select New Point(x, y)).First()
-        Mouse(navigator, "OnMouseDown", p)
-        Mouse(navigator, "OnMouseClick", p)
-    End Sub
-
     ''' <summary>Types text into a box and leaves it.</summary>
     Private Shared Sub Enter(box As Control, text As String)
         box.Text = text
@@ -745,11 +736,6 @@ Public Class AbsenceTests
     Private Shared Sub Raise(control As Control, handler As String)
         GetType(Control).GetMethod(handler, BindingFlags.Instance Or BindingFlags.NonPublic, Nothing, {GetType(EventArgs)}, Nothing).Invoke(control, {EventArgs.Empty})
     End Sub
-
-    ''' <summary>The text of a message box (Mono draws it; its form keeps it).</summary>
-    Private Shared Function MessageOf(box As Form) As String
-        Return CStr(box.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(box))
-    End Function
 
     Private Shared Function AllNodes(node As TreeNode) As IEnumerable(Of TreeNode)
         Return {node}.Concat(node.Nodes.Cast(Of TreeNode)().SelectMany(AddressOf AllNodes))

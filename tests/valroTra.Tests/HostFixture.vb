@@ -143,6 +143,29 @@ Public NotInheritable Class HostFixture
         Return parent.Controls.Cast(Of Control)().SelectMany(Function(c) {c}.Concat(All(c)))
     End Function
 
+    ''' <summary>The text of a message box (Mono draws it and keeps it in msgbox_text); another window's texts.</summary>
+    Public Shared Function MessageOf(window As Form) As String
+        Dim text As Reflection.FieldInfo = window.GetType().GetField("msgbox_text", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+        Return If(text Is Nothing, TextOf(window), CStr(text.GetValue(window)))
+    End Function
+
+    ''' <summary>A click on a day shown by the date navigator, found by its hit test, as the mouse does it.</summary>
+    Public Shared Sub ClickDay(navigator As DevExpress.XtraScheduler.DateNavigator, day As Date)
+        For y As Integer = 0 To navigator.Height - 1 Step 2
+            For x As Integer = 0 To navigator.Width - 1 Step 2
+                Dim e As New MouseEventArgs(MouseButtons.Left, 1, x, y, 0)
+                Dim hit As DevExpress.XtraEditors.Calendar.CalendarHitInfo = navigator.GetHitInfo(e)
+                If hit.HitObject IsNot Nothing AndAlso hit.HitDate = day Then
+                    For Each handler In {"OnMouseDown", "OnMouseUp", "OnMouseClick"}
+                        GetType(Control).GetMethod(handler, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(navigator, {e})
+                    Next
+                    Return
+                End If
+            Next
+        Next
+        Throw New Xunit.Sdk.XunitException(day.ToShortDateString() & " is not shown")
+    End Sub
+
     ''' <summary>The window's text and the texts inside it, for assertion messages.</summary>
     Public Shared Function TextOf(window As Control) As String
         Return window.GetType().Name & ": " & String.Join(" | ", {window}.Concat(All(window)).Select(Function(c) c.Text).Where(Function(t) t <> ""))

@@ -321,25 +321,6 @@ Public Class TimeCatcherTests
 
 #Region "Statistic"
 
-    Private Shared ReadOnly MouseDownMethod As Reflection.MethodInfo = GetType(Control).GetMethod("OnMouseDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
-    Private Shared ReadOnly MouseClickMethod As Reflection.MethodInfo = GetType(Control).GetMethod("OnMouseClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
-
-    ''' <summary>Clicks a day of the date selector's calendar as the mouse does.</summary>
-    Private Shared Sub ClickDay(calendar As DevExpress.XtraScheduler.DateNavigator, day As Date)
-        For y As Integer = 0 To calendar.Height - 1 Step 4
-            For x As Integer = 0 To calendar.Width - 1 Step 4
-                Dim hit = calendar.GetHitInfo(New MouseEventArgs(MouseButtons.None, 0, x, y, 0))
-                If hit.HitObject IsNot Nothing AndAlso hit.HitDate = day Then
-                    Dim e As New MouseEventArgs(MouseButtons.Left, 1, x, y, 0)
-                    MouseDownMethod.Invoke(calendar, {e})
-                    MouseClickMethod.Invoke(calendar, {e})
-                    Return
-                End If
-            Next
-        Next
-        Throw New ArgumentException("not shown: " & day.ToString())
-    End Sub
-
     ''' <summary>The statistic view with the period from the 2nd to the 5th of this month chosen in the date selector.</summary>
     Private Shared Function OpenStatistic(session As HostFixture) As ucTimeCatcherStatistic
         Dim pane As frmTimeCatcherMain = Open(session)
@@ -349,8 +330,8 @@ Public Class TimeCatcherTests
         Dim month As New Date(Date.Today.Year, Date.Today.Month, 1)
         Dim selector As Form = Click(statistic.mnuTimePeriod, Sub(f)
                                                                    Dim calendar = HostFixture.All(f).OfType(Of DevExpress.XtraScheduler.DateNavigator)().Single()
-                                                                   ClickDay(calendar, month.AddDays(4))
-                                                                   ClickDay(calendar, month.AddDays(1))
+                                                                   HostFixture.ClickDay(calendar, month.AddDays(4))
+                                                                   HostFixture.ClickDay(calendar, month.AddDays(1))
                                                                    HostFixture.All(f).OfType(Of Button)().Single().PerformClick()
                                                                End Sub).Single()
         Assert.IsType(Of frmDateSelector)(selector)

@@ -41,15 +41,15 @@ Public Class WorkflowTests
             HostFixture.Run(Sub() pane.btnDatumsauswahl.PerformClick(),
                                Sub(f)
                                    Dim selector As frmDateSelector = DirectCast(f, frmDateSelector)
-                                   ClickDay(selector.Calendar, start)
-                                   ClickDay(selector.Calendar, start.AddDays(13))
+                                   HostFixture.ClickDay(selector.Calendar, start)
+                                   HostFixture.ClickDay(selector.Calendar, start.AddDays(13))
                                    selector.btnOK.PerformClick()
                                End Sub)
             HostFixture.Run(Sub() pane.btnEntscheider.PerformClick(), Pick("Anna Chef"))
             Dim shown As List(Of Form) = HostFixture.Run(Sub() pane.btnAntragSenden.PerformClick())
 
             ' A fresh install is in its trial: no licence refusal, the request goes out.
-            Assert.Equal({session.Addin.objLang.garnovexWorkflow.TXT0107}, shown.Select(AddressOf MessageOf))
+            Assert.Equal({session.Addin.objLang.garnovexWorkflow.TXT0107}, shown.Select(AddressOf HostFixture.MessageOf))
             Dim sent As Outlook.MailItem = Mails(session, Outlook.OlDefaultFolders.olFolderSentMail).Single()
             Dim arrived As Outlook.MailItem = Mails(session, Outlook.OlDefaultFolders.olFolderInbox).Single()
             Assert.Equal("garnovexWorkflow - Antrag / garnovexWorkflow - Application", arrived.Subject)
@@ -94,7 +94,7 @@ Public Class WorkflowTests
             pane.txtBemerkung.Text = "Von mir aus gern."
             Dim shown As List(Of Form) = HostFixture.Run(Sub() pane.btnEntscheidungSenden.PerformClick())
 
-            Assert.Equal({session.Addin.objLang.garnovexWorkflow.TXT0067}, shown.Select(AddressOf MessageOf))
+            Assert.Equal({session.Addin.objLang.garnovexWorkflow.TXT0067}, shown.Select(AddressOf HostFixture.MessageOf))
             Dim passed As Outlook.MailItem = Mails(session, Outlook.OlDefaultFolders.olFolderSentMail).Single()
             Assert.Equal("garnovexWorkflow - Antrag / garnovexWorkflow - Application", passed.Subject)
             Assert.Equal(SecondDecider, passed.Recipients(1).Address)
@@ -193,7 +193,7 @@ Public Class WorkflowTests
 
             Dim shown As List(Of Form) = session.Click(session.Addin.btnWorkflow2)
 
-            Assert.Equal({session.Addin.objLang.garnovexWorkflow.TXT0114.Replace("%1", processed.ToString())}, shown.Select(AddressOf MessageOf))
+            Assert.Equal({session.Addin.objLang.garnovexWorkflow.TXT0114.Replace("%1", processed.ToString())}, shown.Select(AddressOf HostFixture.MessageOf))
             Assert.IsType(Of frmWorkflowEntscheidung)(session.Pane())
         End Using
     End Sub
@@ -397,7 +397,7 @@ Public Class WorkflowTests
             Dim parts As String() = message.Split("."c)
             Dim expected As String = CStr(CallByName(CallByName(session.Addin.objLang, parts(0), CallType.Get), parts(1), CallType.Get))
             If missing = "personnel number" Then expected &= vbNewLine & vbNewLine & "Vier Ziffern"
-            Assert.Equal({expected}, shown.Select(AddressOf MessageOf))
+            Assert.Equal({expected}, shown.Select(AddressOf HostFixture.MessageOf))
             Assert.Empty(Mails(session, Outlook.OlDefaultFolders.olFolderSentMail))
         End Using
     End Sub
@@ -578,32 +578,9 @@ Public Class WorkflowTests
         grid.Rows(index).Selected = True
     End Sub
 
-    ''' <summary>The text of a message box (Mono draws it; it is no control of the window).</summary>
-    Private Shared Function MessageOf(window As Form) As String
-        Dim text As FieldInfo = window.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic)
-        Return If(text Is Nothing, HostFixture.TextOf(window), CStr(text.GetValue(window)))
-    End Function
-
     ''' <summary>The focus leaves the control (its LostFocus handler runs).</summary>
     Private Shared Sub Leave(control As Control)
         Raise(control, "OnLostFocus", EventArgs.Empty)
-    End Sub
-
-    ''' <summary>A click on the day in the date navigator, found by its hit test.</summary>
-    Private Shared Sub ClickDay(navigator As DevExpress.XtraScheduler.DateNavigator, day As Date)
-        For y As Integer = 0 To navigator.Height - 1 Step 3
-            For x As Integer = 0 To navigator.Width - 1 Step 3
-                Dim e As New MouseEventArgs(MouseButtons.Left, 1, x, y, 0)
-                Dim hit As DevExpress.XtraEditors.Calendar.CalendarHitInfo = navigator.GetHitInfo(e)
-                If hit.HitObject IsNot Nothing AndAlso hit.HitDate = day Then
-                    Raise(navigator, "OnMouseDown", e)
-                    Raise(navigator, "OnMouseUp", e)
-                    Raise(navigator, "OnMouseClick", e)
-                    Return
-                End If
-            Next
-        Next
-        Throw New Xunit.Sdk.XunitException(day.ToShortDateString() & " is not shown")
     End Sub
 
     Private Shared Sub Raise(control As Control, handler As String, e As EventArgs)
