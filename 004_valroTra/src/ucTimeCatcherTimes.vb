@@ -54,7 +54,7 @@ Public Class ucTimeCatcherTimes
             ' Tag holds the count as text ("20", "50", "200", "500").
             Dim ItemCount As Integer = CType(CType(sender, ToolStripMenuItem).Tag, Integer)
             SetLastTimesInMainMenu(ItemCount)
-            grdTimes.DataSource = myParent.DataAdapter.GetTimes(cboResource1.SelectedValue.ToString, ItemCount)
+            grdTimes.DataSource = myParent.DataAdapter.GetTimes(cboResource1.Text, ItemCount)
 
         Catch ex As Exception
             HandleExeption(ex)

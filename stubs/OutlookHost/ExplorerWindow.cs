@@ -1,4 +1,4 @@
-// Stand-in for Outlook's explorer window: folder list, the current folder's items and a reading pane in the view area, command bars or ribbon, Options dialog, New Contact and New Contact Group (File menu), an item opened by a double click.
+// Stand-in for Outlook's explorer window: folder list, the current folder's items and a reading pane in the view area, command bars or ribbon, Options dialog, New Contact, New Contact Group and Exit (File menu), an item opened by a double click.
 using System;
 using System.Collections.Generic;
 using System.Drawing;
@@ -34,7 +34,8 @@ namespace OutlookHost
             this.host = host;
             explorer = host.Application.ActiveExplorer();
             Text = "Outlook";
-            ClientSize = new Size(1100, 700);
+            StartPosition = FormStartPosition.Manual;
+            Bounds = Screen.PrimaryScreen.WorkingArea;
 
             items.Columns.Add("Subject", 420);
             items.Columns.Add("From", 200);
@@ -54,6 +55,7 @@ namespace OutlookHost
             ToolStripMenuItem file = new ToolStripMenuItem("File");
             file.DropDownItems.Add("New Contact...", null, (s, e) => ContactDialog.NewContact(this, host.Application));
             file.DropDownItems.Add("New Contact Group...", null, (s, e) => ContactDialog.NewContactGroup(this, host.Application));
+            file.DropDownItems.Add("Exit", null, (s, e) => Close());
             menu.Items.Add(file);
             ToolStripMenuItem tools = new ToolStripMenuItem("Tools");
             tools.DropDownItems.Add("Options...", null, (s, e) => { using (Form d = CreateOptionsDialog()) d.ShowDialog(this); });

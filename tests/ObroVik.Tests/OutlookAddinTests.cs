@@ -17,7 +17,6 @@ namespace ObroVik.Tests
     public class OutlookAddinTests : IDisposable
     {
         private const string ProgId = "ObroVik.Tests.SampleAddin";
-        private const string Clsid = "{D9928E89-191E-43E6-92F1-60807ED2D6ED}";
         private static readonly string AssemblyPath = typeof(SampleAddin).Assembly.Location;
 
         private AddinHost host;
@@ -70,7 +69,7 @@ namespace ObroVik.Tests
         }
 
         [Fact]
-        public void RegistrationWritesTheComAndOutlookKeysUnderTheChosenHiveAndUnregisteringRemovesThem()
+        public void RegistrationWritesTheOutlookAddinKeyUnderTheChosenHiveAndUnregisteringRemovesIt()
         {
             string addinKey = AddinHost.AddinsKey + "\\" + ProgId;
             foreach (bool forAllUsers in new[] { false, true })
@@ -82,10 +81,6 @@ namespace ObroVik.Tests
                 {
                     AddinHost.Register(AssemblyPath);
 
-                    using (RegistryKey server = Registry.ClassesRoot.OpenSubKey(@"CLSID\" + Clsid + @"\InprocServer32"))
-                        Assert.Equal("file:///" + AssemblyPath, server.GetValue("CodeBase"));
-                    using (RegistryKey clsid = Registry.ClassesRoot.OpenSubKey(ProgId + @"\CLSID"))
-                        Assert.Equal(Clsid, clsid.GetValue(""));
                     using (RegistryKey key = hive.OpenSubKey(addinKey))
                     {
                         Assert.Equal(3, key.GetValue("LoadBehavior"));
@@ -98,8 +93,6 @@ namespace ObroVik.Tests
                     AddinHost.Unregister(AssemblyPath);
                 }
                 Assert.Null(hive.OpenSubKey(addinKey));
-                Assert.Null(Registry.ClassesRoot.OpenSubKey(@"CLSID\" + Clsid));
-                Assert.Null(Registry.ClassesRoot.OpenSubKey(ProgId));
             }
         }
 

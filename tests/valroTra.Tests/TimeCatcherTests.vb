@@ -262,13 +262,14 @@ Public Class TimeCatcherTests
         Using session As New HostFixture("14.0.0.0")
             Dim own As String = GetNameForOwnTimes()
             Seed("Bob", Date.Today.AddHours(1), Date.Today.AddHours(2))
+            ' As on a fresh install the own name is not yet in the person list when the pane opens.
+            Dim times As ucTimeCatcherTimes = Open(session).ucTimeCatcherTimes
             Dim table As New DataTable
             table.ReadXml(DataFile)
             For i As Integer = 1 To 501
                 table.Rows.Add(i + 1, Date.Today.AddHours(-i), Date.Today.AddHours(-i + 0.5), own, "P" & i.ToString(), "", "", "", "", "", Date.Now)
             Next
             table.WriteXml(DataFile, XmlWriteMode.WriteSchema)
-            Dim times As ucTimeCatcherTimes = Open(session).ucTimeCatcherTimes
             Dim starts As Func(Of Date()) = Function() times.grdTimes.Rows.Cast(Of DataGridViewRow)().Select(Function(r) CDate(r.Cells(1).Value)).ToArray()
 
             Assert.Empty(Click(times.mnuLastTimes500))

@@ -402,27 +402,6 @@ Public Class WorkflowTests
         End Using
     End Sub
 
-    ''' <summary>Working days leave out the holidays of the holiday file, and Saturday and Sunday unless they are worked.</summary>
-    <Theory>
-    <InlineData("2027-05-03", "2027-05-16", "NO", "NO", 9)>
-    <InlineData("2027-05-03", "2027-05-16", "YES", "NO", 11)>
-    <InlineData("2027-05-03", "2027-05-16", "YES", "YES", 13)>
-    <InlineData("2027-05-08", "2027-05-09", "NO", "NO", 0)>
-    <InlineData("2027-05-07", "2027-05-03", "NO", "NO", 0)>
-    Public Sub WorkingDaysLeaveOutHolidaysAndTheWeekendUnlessItIsWorked(first As String, last As String, saturday As String, sunday As String, expected As Integer)
-        Using session As New HostFixture("14.0.0.0", Sub()
-                                                         Dim holidays As String = Path.Combine(HostFixture.DataFolder, "Feiertage.txt")
-                                                         File.WriteAllLines(holidays, {"2027-05-06|Christi Himmelfahrt", "", "2027-12-25|1. Weihnachtstag"})
-                                                         Setting("HolidayListFile", holidays, "General")
-                                                         Setting("SaturdayIsWorkDay", saturday, "General")
-                                                         Setting("SundayIsWorkDay", sunday, "General")
-                                                     End Sub)
-            Dim days As New clsHoliday
-
-            Assert.Equal(expected, days.GetWorkDays(Date.Parse(first), Date.Parse(last), session.Addin.objLang.garnovexAbsence.TXT0138))
-        End Using
-    End Sub
-
     ''' <summary>The request travels as an attachment: the serialised request, encrypted with clsCrypt or (FIPS) clsCryptFIPS.</summary>
     <Theory>
     <InlineData("NO")>

@@ -12,7 +12,7 @@ namespace ObroVik.XL
   [ComVisible(true)]
   [Guid(RequestedInterfaces.AddinEventsID)]
   [InterfaceType(ComInterfaceType.InterfaceIsIDispatch)]
-  internal interface IOBDELIXAddinModuleEvents
+  public interface IOBDELIXAddinModuleEvents
   {
     [DispId(1)] void AddinInitialize(object sender, EventArgs e);
     [DispId(2)] void AddinStartupComplete(object sender, EventArgs e);
@@ -27,7 +27,7 @@ namespace ObroVik.XL
   [ComVisible(true)]
   [Guid(RequestedInterfaces.ExcelAppEventsID)]
   [InterfaceType(ComInterfaceType.InterfaceIsIDispatch)]
-  internal interface IOBDELIXExcelAppEvents
+  public interface IOBDELIXExcelAppEvents
   {
     [DispId(0x614)] void WindowActivate(object Wb, object Wn);
   }
