@@ -231,6 +231,7 @@ namespace OutlookHost
         private void Rebuild()
         {
             rebuildPending = false;
+            if (IsDisposed) return;   // asked for by the shutdown that closing the window starts
             barsArea.SuspendLayout();
             TabControl old = barsArea.Controls.OfType<TabControl>().FirstOrDefault();
             string selected = old != null && old.SelectedTab != null ? old.SelectedTab.Name : null;
