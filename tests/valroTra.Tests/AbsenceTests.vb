@@ -39,7 +39,7 @@ Public Class AbsenceTests
             Assert.Equal({Date.Today, Date.Today.AddDays(2), True, 1}, {bar("ApptStart"), bar("ApptEnd"), bar("ApptAllDay"), bar("ApptPersID")})
             Assert.Equal({Color.LightGreen.ToArgb(), Color.DarkGreen.ToArgb(), 2}, {bar("ApptBackColor"), bar("ApptBorderColor"), bar("ApptBorderWidth")})
             Assert.Equal(workflowShown, Bars(calendar).Any(Function(r) r("ApptSubject").ToString = "Urlaub (Schulz, Bernd)" AndAlso CInt(r("ApptPersID")) = 2))
-            Assert.True(PixelsOf(calendar.ctrlTimelineView).Any(Function(p) p.Value.ToArgb() = Color.LightGreen.ToArgb()))
+            Assert.True(HostFixture.PixelsOf(calendar.ctrlTimelineView).Any(Function(p) p.Value.ToArgb() = Color.LightGreen.ToArgb()))
 
             ' One step of the scroll bar moves the view by DaysToScroll days and loads the days that came into view.
             Dim shownUntil As Date = calendar.ctrlTimelineView.TimelineView.GetVisibleIntervals.End
@@ -125,7 +125,7 @@ Public Class AbsenceTests
             Dim first As String = folder.Items.Cast(Of Outlook.AppointmentItem)().Single().EntryID
 
             ' Change: another kind, a time of day.
-            Dim dialogs As List(Of Form) = Answer(Sub() DoubleClickBar(calendar, Color.LightGreen),
+            Dim dialogs As List(Of Form) = Answer(Sub() HostFixture.DoubleClickBar(calendar, Color.LightGreen),
                 Function(f) Fill(Of frmAbsence_NewAbsence)(f, Sub(d)
                                                                   Assert.True(d.btnLöschen.Enabled)
                                                                   Assert.Equal(Date.Today, d.dtmVon.DateTime)
@@ -142,7 +142,7 @@ Public Class AbsenceTests
             Assert.Equal("Krankheit (Meier, Anna)", Bars(calendar).Single()("ApptSubject"))
 
             ' Delete.
-            dialogs = Answer(Sub() DoubleClickBar(calendar, Color.LightSteelBlue),
+            dialogs = Answer(Sub() HostFixture.DoubleClickBar(calendar, Color.LightSteelBlue),
                              Function(f) Fill(Of frmAbsence_NewAbsence)(f, Sub(d) d.btnLöschen.PerformClick()))
             Assert.Empty(dialogs.Select(AddressOf HostFixture.TextOf))
             Assert.Equal(0, folder.Items.Count)
@@ -258,7 +258,7 @@ Public Class AbsenceTests
 
             ' The closed period opens with its own accounts and cannot be closed again.
             statistic.lbxAccounts.SelectedIndex = 1
-            Assert.Empty(Answer(Sub() Raise(statistic.lbxAccounts, "OnClick")).Select(AddressOf HostFixture.TextOf))
+            Assert.Empty(Answer(Sub() HostFixture.Raise(statistic.lbxAccounts, "OnClick", EventArgs.Empty)).Select(AddressOf HostFixture.TextOf))
             Assert.Equal(New Date(year, 1, 1) & " - " & New Date(year, 12, 31), statistic.lblStatisticPeriod.Text)
             Assert.Equal({"+5d 0h 0m", "-3d 0h 0m", "+32d 0h 0m"}, Row(statistic, 0).Skip(4).Take(3))
             Assert.False(statistic.mnuFinalize.Enabled)
@@ -712,29 +712,10 @@ Public Class AbsenceTests
         Return DirectCast(calendar.ctrlTimelineView.Storage.Appointments.DataSource, DataTable).Rows.Cast(Of DataRow)().ToList()
     End Function
 
-    ''' <summary>The control as it is drawn: each point with its colour.</summary>
-    Private Shared Function PixelsOf(control As Control) As IEnumerable(Of KeyValuePair(Of Point, Color))
-        Dim picture As New Bitmap(control.Width, control.Height)
-        control.DrawToBitmap(picture, New Rectangle(Point.Empty, control.Size))
-        Return From x In Enumerable.Range(0, picture.Width) From y In Enumerable.Range(0, picture.Height)
-               Select New KeyValuePair(Of Point, Color)(New Point(x, y), Color.FromArgb(picture.GetPixel(x, y).ToArgb()))
-    End Function
-
-    ''' <summary>A double click in the middle of what is drawn in the bar's colour.</summary>
-    Private Shared Sub DoubleClickBar(calendar As ucAbsenceCalendar, back As Color)
-        Dim points As Point() = PixelsOf(calendar.ctrlTimelineView).Where(Function(c) c.Value.ToArgb() = back.ToArgb()).Select(Function(c) c.Key).ToArray()
-        Mouse(calendar.ctrlTimelineView, "OnMouseDoubleClick", New Point(CInt(points.Average(Function(p) p.X)), CInt(points.Average(Function(p) p.Y))), 2)
-    End Sub
-
     ''' <summary>Types text into a box and leaves it.</summary>
     Private Shared Sub Enter(box As Control, text As String)
         box.Text = text
-        Raise(box, "OnLostFocus")
-    End Sub
-
-    ''' <summary>Raises an event of a control (Click, LostFocus) as the user's action does.</summary>
-    Private Shared Sub Raise(control As Control, handler As String)
-        GetType(Control).GetMethod(handler, BindingFlags.Instance Or BindingFlags.NonPublic, Nothing, {GetType(EventArgs)}, Nothing).Invoke(control, {EventArgs.Empty})
+        HostFixture.Raise(box, "OnLostFocus", EventArgs.Empty)
     End Sub
 
     Private Shared Function AllNodes(node As TreeNode) As IEnumerable(Of TreeNode)
@@ -742,8 +723,8 @@ Public Class AbsenceTests
     End Function
 
     ''' <summary>Raises a mouse event of a control as the mouse does.</summary>
-    Private Shared Sub Mouse(control As Control, handler As String, p As Point, Optional clicks As Integer = 1)
-        GetType(Control).GetMethod(handler, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(control, {New MouseEventArgs(MouseButtons.Left, clicks, p.X, p.Y, 0)})
+    Private Shared Sub Mouse(control As Control, handler As String, p As Point)
+        HostFixture.Raise(control, handler, New MouseEventArgs(MouseButtons.Left, 1, p.X, p.Y, 0))
     End Sub
 
     ''' <summary>
@@ -753,23 +734,13 @@ Public Class AbsenceTests
     ''' windows its own clicks open with a further Answer.
     ''' </summary>
     Private Shared Function Answer(action As Action, ParamArray handlers As Func(Of Form, Boolean)()) As List(Of Form)
-        Dim seen As List(Of Form) = Application.OpenForms.Cast(Of Form)().ToList()
         Dim others As New List(Of Form)
-        Using watch As New Windows.Forms.Timer With {.Interval = 100}
-            AddHandler watch.Tick, Sub()
-                                       For Each f As Form In Application.OpenForms.Cast(Of Form)().ToArray()
-                                           If f.Modal AndAlso f.Visible AndAlso Not seen.Contains(f) Then
-                                               seen.Add(f)
-                                               If Not handlers.Any(Function(h) h(f)) Then
-                                                   others.Add(f)
-                                                   f.Close()
-                                               End If
-                                           End If
-                                       Next
-                                   End Sub
-            watch.Start()
-            action()
-        End Using
+        HostFixture.Watch(action, Application.OpenForms.Cast(Of Form)().ToList(), Sub(f)
+                                                                                      If Not handlers.Any(Function(h) h(f)) Then
+                                                                                          others.Add(f)
+                                                                                          f.Close()
+                                                                                      End If
+                                                                                  End Sub)
         Return others
     End Function
 

@@ -110,33 +110,40 @@ Public NotInheritable Class HostFixture
         Dim opened As New List(Of Form)
         Dim queue As New Queue(Of Action(Of Form))(answers)
         Dim failure As Exception = Nothing
+        Watch(action, opened, Sub(f)
+                                  If queue.Count = 0 Then
+                                      f.Close()
+                                  Else
+                                      Dim reply As Action(Of Form) = queue.Dequeue()
+                                      f.BeginInvoke(New Action(Sub()
+                                                                   Try
+                                                                       reply(f)
+                                                                   Catch ex As Exception
+                                                                       If failure Is Nothing Then failure = ex
+                                                                       f.Close()
+                                                                   End Try
+                                                               End Sub))
+                                  End If
+                              End Sub)
+        If failure IsNot Nothing Then Throw New Exception("An answer failed: " & failure.Message, failure)
+        Return opened
+    End Function
+
+    ''' <summary>Runs action while a timer hands each modal window that shows and is not in seen to respond, once (it is added to seen).</summary>
+    Public Shared Sub Watch(action As Action, seen As List(Of Form), respond As Action(Of Form))
         Using watch As New Windows.Forms.Timer With {.Interval = 100}
             AddHandler watch.Tick, Sub()
                                        For Each f As Form In Application.OpenForms.Cast(Of Form)().ToArray()
-                                           If f.Modal AndAlso f.Visible AndAlso Not opened.Contains(f) Then
-                                               opened.Add(f)
-                                               If queue.Count = 0 Then
-                                                   f.Close()
-                                               Else
-                                                   Dim reply As Action(Of Form) = queue.Dequeue()
-                                                   f.BeginInvoke(New Action(Sub()
-                                                                                Try
-                                                                                    reply(f)
-                                                                                Catch ex As Exception
-                                                                                    If failure Is Nothing Then failure = ex
-                                                                                    f.Close()
-                                                                                End Try
-                                                                            End Sub))
-                                               End If
+                                           If f.Modal AndAlso f.Visible AndAlso Not seen.Contains(f) Then
+                                               seen.Add(f)
+                                               respond(f)
                                            End If
                                        Next
                                    End Sub
             watch.Start()
             action()
         End Using
-        If failure IsNot Nothing Then Throw New Exception("An answer failed: " & failure.Message, failure)
-        Return opened
-    End Function
+    End Sub
 
     ''' <summary>A control and everything inside it.</summary>
     Public Shared Function All(parent As Control) As IEnumerable(Of Control)
@@ -157,13 +164,32 @@ Public NotInheritable Class HostFixture
                 Dim hit As DevExpress.XtraEditors.Calendar.CalendarHitInfo = navigator.GetHitInfo(e)
                 If hit.HitObject IsNot Nothing AndAlso hit.HitDate = day Then
                     For Each handler In {"OnMouseDown", "OnMouseUp", "OnMouseClick"}
-                        GetType(Control).GetMethod(handler, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(navigator, {e})
+                        Raise(navigator, handler, e)
                     Next
                     Return
                 End If
             Next
         Next
         Throw New Xunit.Sdk.XunitException(day.ToShortDateString() & " is not shown")
+    End Sub
+
+    ''' <summary>Raises a control's event as the platform does, through its protected On... method.</summary>
+    Public Shared Sub Raise(control As Control, method As String, e As EventArgs)
+        control.GetType().GetMethod(method, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic, Nothing, {e.GetType()}, Nothing).Invoke(control, {e})
+    End Sub
+
+    ''' <summary>The control as it is drawn: each point with its colour.</summary>
+    Public Shared Function PixelsOf(control As Control) As IEnumerable(Of KeyValuePair(Of Drawing.Point, Drawing.Color))
+        Dim picture As New Drawing.Bitmap(control.Width, control.Height)
+        control.DrawToBitmap(picture, New Drawing.Rectangle(Drawing.Point.Empty, control.Size))
+        Return From x In Enumerable.Range(0, picture.Width) From y In Enumerable.Range(0, picture.Height)
+               Select New KeyValuePair(Of Drawing.Point, Drawing.Color)(New Drawing.Point(x, y), Drawing.Color.FromArgb(picture.GetPixel(x, y).ToArgb()))
+    End Function
+
+    ''' <summary>A double click in the middle of what the absence calendar draws in the bar's colour, as the mouse does.</summary>
+    Public Shared Sub DoubleClickBar(calendar As ucAbsenceCalendar, back As Drawing.Color)
+        Dim points As Drawing.Point() = PixelsOf(calendar.ctrlTimelineView).Where(Function(c) c.Value.ToArgb() = back.ToArgb()).Select(Function(c) c.Key).ToArray()
+        Raise(calendar.ctrlTimelineView, "OnMouseDoubleClick", New MouseEventArgs(MouseButtons.Left, 2, CInt(points.Average(Function(p) p.X)), CInt(points.Average(Function(p) p.Y)), 0))
     End Sub
 
     ''' <summary>The window's text and the texts inside it, for assertion messages.</summary>

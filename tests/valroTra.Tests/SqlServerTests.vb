@@ -173,16 +173,6 @@ Public Class SqlServerTests
         Return DirectCast(calendar.ctrlTimelineView.Storage.Appointments.DataSource, DataTable).Rows.Cast(Of DataRow)().Where(Function(r) r.RowState <> DataRowState.Deleted).ToArray()
     End Function
 
-    ''' <summary>Double-clicks the middle of what the calendar draws in the colour, as the mouse does.</summary>
-    Private Shared Sub DoubleClickBar(calendar As ucAbsenceCalendar, back As Drawing.Color)
-        Dim view As Control = calendar.ctrlTimelineView
-        Dim picture As New Drawing.Bitmap(view.Width, view.Height)
-        view.DrawToBitmap(picture, New Drawing.Rectangle(0, 0, view.Width, view.Height))
-        Dim points = (From x In Enumerable.Range(0, view.Width) From y In Enumerable.Range(0, view.Height) Where picture.GetPixel(x, y).ToArgb() = back.ToArgb() Select New Drawing.Point(x, y)).ToArray()
-        GetType(Control).GetMethod("OnMouseDoubleClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(view,
-            {New MouseEventArgs(MouseButtons.Left, 2, CInt(points.Average(Function(p) p.X)), CInt(points.Average(Function(p) p.Y)), 0)})
-    End Sub
-
     <Fact>
     Public Sub AbsencesOnTheDatabaseAreMadeChangedAndDeletedInTheCalendarAndCountedInTheStatistic()
         Using session As New HostFixture("14.0.0.0")
@@ -210,7 +200,7 @@ Public Class SqlServerTests
                          {bar("ApptSubject"), bar("ApptStart"), bar("ApptEnd"), bar("ApptAllDay"), bar("ApptEntryID"), bar("ApptStoreID")})
 
             ' Changed in the same run: Monday only.
-            reports = HostFixture.Run(Sub() DoubleClickBar(calendar, Drawing.Color.LightGreen),
+            reports = HostFixture.Run(Sub() HostFixture.DoubleClickBar(calendar, Drawing.Color.LightGreen),
                 Sub(f)
                     With DirectCast(f, frmAbsence_NewAbsence)
                         .dtmBis.DateTime = monday
@@ -229,7 +219,7 @@ Public Class SqlServerTests
 
             ' Back to the calendar, deleted.
             statistic.mnuCalendar.PerformClick()
-            reports = HostFixture.Run(Sub() DoubleClickBar(calendar, Drawing.Color.LightGreen), Sub(f) DirectCast(f, frmAbsence_NewAbsence).btnLöschen.PerformClick())
+            reports = HostFixture.Run(Sub() HostFixture.DoubleClickBar(calendar, Drawing.Color.LightGreen), Sub(f) DirectCast(f, frmAbsence_NewAbsence).btnLöschen.PerformClick())
             Assert.Empty(reports.Skip(1).Select(AddressOf HostFixture.TextOf))
             Assert.Empty(Bars(calendar))
             Assert.Empty(Bars(OpenCalendar(session)))

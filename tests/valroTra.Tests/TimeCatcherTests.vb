@@ -25,10 +25,9 @@ Public Class TimeCatcherTests
         Registry.CurrentUser.CreateSubKey(Settings).SetValue(name, value)
     End Sub
 
-    ''' <summary>Raises a control's event as the platform does, through its On... method.</summary>
+    ''' <summary>Raises a control's event as the platform does (HostFixture.Raise) and lets the pane follow.</summary>
     Private Shared Sub Raise(control As Control, method As String, e As EventArgs)
-        Dim target As Reflection.MethodInfo = control.GetType().GetMethod(method, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing, {e.GetType()}, Nothing)
-        target.Invoke(control, {e})
+        HostFixture.Raise(control, method, e)
         Application.DoEvents()
     End Sub
 

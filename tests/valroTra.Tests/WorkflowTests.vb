@@ -1,5 +1,4 @@
 Imports System.IO
-Imports System.Reflection
 Imports Microsoft.Win32
 Imports Xunit
 Imports Outlook = Microsoft.Office.Interop.Outlook
@@ -559,11 +558,7 @@ Public Class WorkflowTests
 
     ''' <summary>The focus leaves the control (its LostFocus handler runs).</summary>
     Private Shared Sub Leave(control As Control)
-        Raise(control, "OnLostFocus", EventArgs.Empty)
-    End Sub
-
-    Private Shared Sub Raise(control As Control, handler As String, e As EventArgs)
-        control.GetType().GetMethod(handler, BindingFlags.Instance Or BindingFlags.NonPublic, Nothing, {e.GetType()}, Nothing).Invoke(control, {e})
+        HostFixture.Raise(control, "OnLostFocus", EventArgs.Empty)
     End Sub
 
 #End Region

@@ -97,7 +97,7 @@ namespace ObroVik.OL
 
     private void Start()
     {
-      explorer = ((Outlook._Application)((OBDELIXAddinModule)owner).HostApplication).ActiveExplorer();
+      explorer = ((OBDELIXAddinModule)owner).Explorer;
       explorer.FolderSwitch += FolderSwitch;
     }
 
