@@ -559,7 +559,15 @@ Public Class OutlookAddIn
         ' by EntryID; elsewhere it stays pending.
         If objExpl.CurrentFolder.EntryID = OutlookApp.Session.GetDefaultFolder(Outlook.OlDefaultFolders.olFolderInbox).EntryID Then
             If blnSetKennzeichen AndAlso strSelMailEntryID IsNot Nothing Then
-                SelectetItem = CType(Me.OutlookApp.Session.GetItemFromID(strSelMailEntryID, strSelMailStoreID), Outlook.MailItem)
+                Try
+                    SelectetItem = CType(Me.OutlookApp.Session.GetItemFromID(strSelMailEntryID, strSelMailStoreID), Outlook.MailItem)
+                Catch ex As COMException
+                    ' The mail can no longer be found under this ID, so the pending mark is dropped.
+                    blnSetKennzeichen = False
+                    strSelMailEntryID = Nothing
+                    strSelMailStoreID = Nothing
+                    Exit Sub
+                End Try
                 ' The third argument False adds the property to the item only, not as a column of
                 ' the folder.
                 myUserProperty = SelectetItem.UserProperties.Add("garnovexWorkflowInfo:EMailProcessed", Outlook.OlUserPropertyType.olDateTime, False)
@@ -574,8 +582,8 @@ Public Class OutlookAddIn
 
                 SelectetItem.Save()
 
-                ' Cleared only after Save succeeds, so each mail is marked once; if an earlier
-                ' step throws, the mark stays pending for the next selection change.
+                ' Cleared only after Save succeeds, so each mail is marked once; if a step after
+                ' the lookup throws, the mark stays pending for the next selection change.
                 blnSetKennzeichen = False
                 strSelMailEntryID = Nothing
                 strSelMailStoreID = Nothing
