@@ -198,7 +198,7 @@ Public Class clsAbsenceDesignAndConfig
 
             Dim _rowcount As Integer = dtAbsence.Rows.Count
 
-            For i = 0 To _rowcount
+            For i = 0 To _rowcount - 1
                 If dtAbsence.Rows(i).Item(0).ToString = id Then
                     index = i
                     Exit For
@@ -242,7 +242,9 @@ Public Class clsAbsenceDesignAndConfig
             dtAbsence.WriteXml(strDataFile, XmlWriteMode.WriteSchema)
 
         Catch ex As Exception
+            HandleExeption(ex)
         Finally
+            If frm IsNot Nothing Then frm.Dispose()
             frm = Nothing
         End Try
     End Sub
@@ -303,7 +305,7 @@ Public Class clsAbsenceDesignAndConfig
                     End If
                 Next
                 If Not Exists Then
-                    Me.dtAbsence.Rows(i).Delete()
+                    Me.dtAbsence.Rows.RemoveAt(i)
                     ' The file is rewritten after each single deletion, as AddItem does after each
                     ' single addition.
                     dtAbsence.WriteXml(strDataFile, XmlWriteMode.WriteSchema)
@@ -337,7 +339,7 @@ Public Class clsAbsenceDesignAndConfig
             dtAbsence.WriteXml(strDataFile, XmlWriteMode.WriteSchema)
         Catch ex As Exception
         Finally
-            dv.Dispose()
+            If dv IsNot Nothing Then dv.Dispose()
         End Try
     End Sub
 
