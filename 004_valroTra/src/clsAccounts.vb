@@ -39,15 +39,19 @@ Public Class clsAccounts
             For Each AccountsFile As String In accountsfiles
                 accounstfile_info = New IO.FileInfo(AccountsFile)
 
-                accounstslist_line = New Object(3) {}
-                accounstslist_line.SetValue(GetStartDate(accounstfile_info.Name), 0)
-                accounstslist_line.SetValue(GetEndDate(accounstfile_info.Name), 1)
-                accounstslist_line.SetValue(AccountsFile, 2)
-                ' The display text is "start - end" in the short date format. The FileName column
-                ' holds the full path, but dates are parsed from FileInfo.Name only.
-                accounstslist_line.SetValue(FormatDateTime(CType(accounstslist_line(0).ToString, Date), DateFormat.ShortDate) & " - " &
-                                            FormatDateTime(CType(accounstslist_line(1).ToString, Date), DateFormat.ShortDate), 3)
-                _accountslist.Rows.Add(accounstslist_line)
+                Try
+                    accounstslist_line = New Object(3) {}
+                    accounstslist_line.SetValue(GetStartDate(accounstfile_info.Name), 0)
+                    accounstslist_line.SetValue(GetEndDate(accounstfile_info.Name), 1)
+                    accounstslist_line.SetValue(AccountsFile, 2)
+                    ' The display text is "start - end" in the short date format. The FileName column
+                    ' holds the full path, but dates are parsed from FileInfo.Name only.
+                    accounstslist_line.SetValue(FormatDateTime(CType(accounstslist_line(0).ToString, Date), DateFormat.ShortDate) & " - " &
+                                                FormatDateTime(CType(accounstslist_line(1).ToString, Date), DateFormat.ShortDate), 3)
+                    _accountslist.Rows.Add(accounstslist_line)
+                Catch ex As Exception
+                    HandleExeption(ex)
+                End Try
 
             Next
 
