@@ -8,6 +8,7 @@ Class clsApptAction
     Dim dsActions As DataSet = Nothing
     Dim dtActions As DataTable = Nothing
     Dim strDataFile As String = Nothing
+    Dim blnNewItem As Boolean = False
 
     Public Sub New()
         If OBDELIXAddinModule.CurrentInstance Is Nothing Then
@@ -45,8 +46,11 @@ Class clsApptAction
 
         Try
             strDataFile = Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData) & "\garnovexWorkflowAppointmentAktion.xml"
-            ' An existing file at this fixed path is deleted and replaced by an empty list.
-            If File.Exists(strDataFile) Then File.Delete(strDataFile)
+            ' An existing file at this fixed path is kept and stored as the setting.
+            If File.Exists(strDataFile) Then
+                modSettings.AppointmentActionFile = strDataFile
+                Exit Sub
+            End If
             dsActions = New DataSet("ActionList")
             dtActions = New DataTable("AppointmentAction")
             dtActions.Columns.Add("ID", Type.GetType("System.String"))
@@ -142,7 +146,7 @@ Class clsApptAction
         ' second share an ID, and lookups by ID reach only the first of them.
         Dim strID As String = Format(Date.Now, "yyyyMMddHHmmss")
         ' Needs a loaded table and runs outside a Try. The row exists before the dialog opens, so
-        ' a cancelled dialog leaves it with empty values, and EditItem writes it to the file.
+        ' EditItem removes it again when the dialog is cancelled.
         Dim NewRow As DataRow = dtActions.Rows.Add()
         NewRow("ID") = strID
         NewRow("AppTypeID") = String.Empty
@@ -152,7 +156,9 @@ Class clsApptAction
         NewRow("CalStoreID") = String.Empty
         NewRow("PubData") = False
         NewRow("Anonym") = False
+        blnNewItem = True
         EditItem(strID)
+        blnNewItem = False
     End Sub
 
     Friend Sub EditItem(id As String)
@@ -190,14 +196,17 @@ Class clsApptAction
                 dtActions.Rows(n).Item(5) = objFrm.CalStoreID
                 dtActions.Rows(n).Item(6) = objFrm.PubData
                 dtActions.Rows(n).Item(7) = objFrm.Anonym
+            ElseIf blnNewItem Then
+                dtActions.Rows.RemoveAt(dtActions.Rows.Count - 1)
             End If
 
-            ' The file is written whether or not the dialog saved, which also persists a row just
-            ' added by AddItem. Exceptions here are swallowed.
+            ' The file is written whether or not the dialog saved; a row just added by AddItem is
+            ' removed first when the dialog was not saved. Exceptions here are shown to the user.
             dsActions.WriteXml(strDataFile, XmlWriteMode.WriteSchema)
         Catch ex As Exception
-
+            HandleExeption(ex)
         Finally
+            If objFrm IsNot Nothing Then objFrm.Dispose()
             objFrm = Nothing
         End Try
     End Sub
