@@ -202,6 +202,9 @@ Public Class clsCorrection
         Catch ex As Exception
             HandleExeption(ex)
 
+        Finally
+            If frmDetail IsNot Nothing Then frmDetail.Dispose()
+
         End Try
 
     End Sub
