@@ -64,7 +64,7 @@ Public Class clsDateAndTime
             ' ignored. A digit must come first, after an optional sign, so leading whitespace
             ' fails. Any run of non-digits separates the parts, so "2d 3h 15m", "2:3:15" and
             ' "2 3 15" all give 2, 3 and 15.
-            oRegEx = New Regex("(?<sign>^[+|-]{0,1})(?<days>[0-9]{1,})(?<sep1>[^0-9|$]{0,})(?<hours>[0-9|$]{0,})(?<sep2>[^0-9|$]{0,})(?<mins>[0-9|$]{0,})(?<sep3>[^0-9|$]{0,})", RegexOptions.IgnoreCase)
+            oRegEx = New Regex("(?<sign>^[+-]{0,1})(?<days>[0-9]{1,})(?<sep1>[^0-9]{0,})(?<hours>[0-9]{0,})(?<sep2>[^0-9]{0,})(?<mins>[0-9]{0,})(?<sep3>[^0-9]{0,})", RegexOptions.IgnoreCase)
 
 
             oMatch = oRegEx.Match(value)
@@ -86,8 +86,8 @@ Public Class clsDateAndTime
             If oMatch.Groups("days").ToString.Trim.Length = 0 Then
                 _days = 0
             Else
-                ' A digit run too long for Int32 makes CInt throw. The catch then leaves
-                ' _valid True, with the fields parsed so far already updated.
+                ' A digit run too long for Int32 makes CInt throw. The catch then sets
+                ' _valid False, with the fields parsed so far already updated.
                 _days = CInt(oMatch.Groups("days").ToString.Trim)
             End If
 
@@ -104,6 +104,7 @@ Public Class clsDateAndTime
 
         Catch ex As Exception
             HandleExeption(ex)
+            _valid = False
         Finally
             oRegEx = Nothing
             oMatch = Nothing
@@ -121,7 +122,7 @@ Public Class clsDateAndTime
 
         Try
 
-            oRegEx = New Regex("(?<sign>^[+|-]{0,1})(?<hours>[0-9]{1,})(?<sep1>[^0-9|$]{0,})(?<mins>[0-9|$]{0,})(?<sep2>[^0-9|$]{0,})", RegexOptions.IgnoreCase)
+            oRegEx = New Regex("(?<sign>^[+-]{0,1})(?<hours>[0-9]{1,})(?<sep1>[^0-9]{0,})(?<mins>[0-9]{0,})(?<sep2>[^0-9]{0,})", RegexOptions.IgnoreCase)
 
 
             oMatch = oRegEx.Match(value)
@@ -152,6 +153,7 @@ Public Class clsDateAndTime
 
         Catch ex As Exception
             HandleExeption(ex)
+            _valid = False
         Finally
             oRegEx = Nothing
             oMatch = Nothing
