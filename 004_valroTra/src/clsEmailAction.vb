@@ -9,6 +9,7 @@ Public Class clsEmailAction
     Dim dsActions As DataSet = Nothing
     Dim dtActions As DataTable = Nothing
     Dim strDataFile As String = Nothing
+    Dim strNewID As String = Nothing
 
     Public Sub New()
         If OBDELIXAddinModule.CurrentInstance Is Nothing Then
@@ -36,9 +37,11 @@ Public Class clsEmailAction
 
         Try
             strDataFile = Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData) & "\garnovexWorkflowEMailAktion.xml"
-            ' Any file already at this fixed path is deleted, so its entries give way to an empty
-            ' list.
-            If File.Exists(strDataFile) Then File.Delete(strDataFile)
+            ' Any file already at this fixed path is kept and used as the action file.
+            If File.Exists(strDataFile) Then
+                modSettings.EMailActionFile = strDataFile
+                Exit Sub
+            End If
             dsActions = New DataSet("ActionList")
             dtActions = New DataTable("EMailAction")
             dtActions.Columns.Add("ID", Type.GetType("System.String"))
@@ -127,8 +130,8 @@ Public Class clsEmailAction
         ' A 14-digit ID from the current time to the second. Two rows added within one second
         ' share it, and lookups by ID then find only the first.
         Dim strID As String = Format(Date.Now, "yyyyMMddHHmmss")
-        ' Needs a loaded table, and this is outside any Try. Because the row is added before the
-        ' dialog, cancelling keeps an empty entry, which EditItem then saves.
+        ' Needs a loaded table, and this is outside any Try. The row is added before the
+        ' dialog, and EditItem removes it again when the dialog is cancelled.
         Dim NewRow As DataRow = dtActions.Rows.Add()
         NewRow("ID") = strID
         NewRow("AppTypeID") = String.Empty
@@ -136,7 +139,9 @@ Public Class clsEmailAction
         NewRow("RecipEMail") = String.Empty
         NewRow("RecipName") = String.Empty
         NewRow("PubData") = False
+        strNewID = strID
         EditItem(strID)
+        strNewID = Nothing
     End Sub
 
     Friend Sub EditItem(id As String)
@@ -170,6 +175,8 @@ Public Class clsEmailAction
                 dtActions.Rows(n).Item(3) = objFrm.RecipEMail
                 dtActions.Rows(n).Item(4) = objFrm.RecipName
                 dtActions.Rows(n).Item(5) = objFrm.PubData
+            ElseIf id = strNewID Then
+                dtActions.Rows.RemoveAt(dtActions.Rows.Count - 1)
             End If
 
             ' Saved even when the dialog was cancelled. Failures go to HandleExeption rather than
@@ -178,6 +185,7 @@ Public Class clsEmailAction
         Catch ex As Exception
             HandleExeption(ex)
         Finally
+            If objFrm IsNot Nothing Then objFrm.Dispose()
             objFrm = Nothing
         End Try
     End Sub
