@@ -401,6 +401,7 @@ Public Class clsHtmlReport
         Text = "</table>"
         sb.AppendLine(Text)
 
+        On Error GoTo 0
         ' StreamWriter given a path replaces any existing file.
         Dim sr As New System.IO.StreamWriter(FileName)
         sr.WriteLine(sb.ToString)
@@ -469,7 +470,7 @@ Public Class clsHtmlReport
         ' is written. Each side is written explicitly as solid or none, and the closing quote
         ' comes after the bottom side.
         If Len(ReportBorderColor) > 0 Then
-            Text = "style=""border-width: 1; border-color:#" & ReportBorderColor & "; "
+            Text = " style=""border-width: 1; border-color:#" & ReportBorderColor & "; "
             If CellBorderLeft(idxCol, idxRow) Then
                 Text = Text & "border-left-style: solid; "
             Else
