@@ -252,6 +252,7 @@ Public Class clsPersonal
             Me.dsPersonal.WriteXml(strDataFile, XmlWriteMode.WriteSchema)
         Catch ex As Exception
         Finally
+            If frm IsNot Nothing Then frm.Dispose()
             frm = Nothing
         End Try
     End Sub
@@ -333,13 +334,16 @@ Public Class clsPersonal
 
             ' The sorted copy replaces dtPersonal. A grid bound earlier still shows the previous
             ' table until FillDataGridView runs again.
-            Me.dtPersonal = dv.ToTable
+            Dim dtSorted As DataTable = dv.ToTable
+            Me.dsPersonal.Tables.Remove(Me.dtPersonal)
+            Me.dsPersonal.Tables.Add(dtSorted)
+            Me.dtPersonal = dtSorted
 
             'Save
             Me.dtPersonal.WriteXml(strDataFile, XmlWriteMode.WriteSchema)
         Catch ex As Exception
         Finally
-            dv.Dispose()
+            If dv IsNot Nothing Then dv.Dispose()
         End Try
     End Sub
 
