@@ -102,7 +102,7 @@ Public Class clsSqlServerTester
         _SqlServerConnectionIsOK = True
 
         If _SqlConnectionString_Org.Length = 0 OrElse _SqlConnectionString_Org.IndexOf("<") >= 0 OrElse _SqlConnectionString_Org.IndexOf(">") >= 0 Then
-            Return
+            GoTo CloseConnection
         End If
 
         ' The same connection is reopened with the full string, catalog included.
@@ -126,107 +126,110 @@ Public Class clsSqlServerTester
             ' CBool turns a count of 0 into False and anything else into True. The first missing
             ' object ends the check with the objects flag still False.
             If CBool(comm.ExecuteScalar()) = False Then
-                Return
+                GoTo CloseConnection
             End If
 
             comm.CommandText = "SELECT Count(*) FROM sys.objects WHERE object_id = OBJECT_ID('CopyTimes') AND type = 'P'"
             If CBool(comm.ExecuteScalar()) = False Then
-                Return
+                GoTo CloseConnection
             End If
 
             comm.CommandText = "SELECT Count(*) FROM sys.objects WHERE object_id = OBJECT_ID('GetNextDateTime') AND type = 'P'"
             If CBool(comm.ExecuteScalar()) = False Then
-                Return
+                GoTo CloseConnection
             End If
 
             comm.CommandText = "SELECT Count(*) FROM sys.objects WHERE object_id = OBJECT_ID('GetResources_Res1') AND type = 'P'"
             If CBool(comm.ExecuteScalar()) = False Then
-                Return
+                GoTo CloseConnection
             End If
 
             comm.CommandText = "SELECT Count(*) FROM sys.objects WHERE object_id = OBJECT_ID('GetResources_Res2_1') AND type = 'P'"
             If CBool(comm.ExecuteScalar()) = False Then
-                Return
+                GoTo CloseConnection
             End If
 
             comm.CommandText = "SELECT Count(*) FROM sys.objects WHERE object_id = OBJECT_ID('GetResources_Res2_1_by_Res1') AND type = 'P'"
             If CBool(comm.ExecuteScalar()) = False Then
-                Return
+                GoTo CloseConnection
             End If
 
             comm.CommandText = "SELECT Count(*) FROM sys.objects WHERE object_id = OBJECT_ID('GetResources_Res2_2') AND type = 'P'"
             If CBool(comm.ExecuteScalar()) = False Then
-                Return
+                GoTo CloseConnection
             End If
 
             comm.CommandText = "SELECT Count(*) FROM sys.objects WHERE object_id = OBJECT_ID('GetResources_Res2_2_by_Res1') AND type = 'P'"
             If CBool(comm.ExecuteScalar()) = False Then
-                Return
+                GoTo CloseConnection
             End If
 
             comm.CommandText = "SELECT Count(*) FROM sys.objects WHERE object_id = OBJECT_ID('GetResources_Res2_2_by_Res1_and_Res2_1') AND type = 'P'"
             If CBool(comm.ExecuteScalar()) = False Then
-                Return
+                GoTo CloseConnection
             End If
 
             comm.CommandText = "SELECT Count(*) FROM sys.objects WHERE object_id = OBJECT_ID('GetResources_Res2_2_by_Res2_1') AND type = 'P'"
             If CBool(comm.ExecuteScalar()) = False Then
-                Return
+                GoTo CloseConnection
             End If
 
             comm.CommandText = "SELECT Count(*) FROM sys.objects WHERE object_id = OBJECT_ID('GetResources_Res3_1') AND type = 'P'"
             If CBool(comm.ExecuteScalar()) = False Then
-                Return
+                GoTo CloseConnection
             End If
 
             comm.CommandText = "SELECT Count(*) FROM sys.objects WHERE object_id = OBJECT_ID('GetResources_Res3_1_by_Res1') AND type = 'P'"
             If CBool(comm.ExecuteScalar()) = False Then
-                Return
+                GoTo CloseConnection
             End If
 
             comm.CommandText = "SELECT Count(*) FROM sys.objects WHERE object_id = OBJECT_ID('GetResources_Res3_2') AND type = 'P'"
             If CBool(comm.ExecuteScalar()) = False Then
-                Return
+                GoTo CloseConnection
             End If
 
             comm.CommandText = "SELECT Count(*) FROM sys.objects WHERE object_id = OBJECT_ID('GetResources_Res3_2_by_Res1') AND type = 'P'"
             If CBool(comm.ExecuteScalar()) = False Then
-                Return
+                GoTo CloseConnection
             End If
 
             comm.CommandText = "SELECT Count(*) FROM sys.objects WHERE object_id = OBJECT_ID('GetResources_Res3_2_by_Res1_and_Res3_1') AND type = 'P'"
             If CBool(comm.ExecuteScalar()) = False Then
-                Return
+                GoTo CloseConnection
             End If
 
             comm.CommandText = "SELECT Count(*) FROM sys.objects WHERE object_id = OBJECT_ID('GetResources_Res3_2_by_Res3_1') AND type = 'P'"
             If CBool(comm.ExecuteScalar()) = False Then
-                Return
+                GoTo CloseConnection
             End If
 
             comm.CommandText = "SELECT Count(*) FROM sys.objects WHERE object_id = OBJECT_ID('GetStatistic_by_Date') AND type = 'P'"
             If CBool(comm.ExecuteScalar()) = False Then
-                Return
+                GoTo CloseConnection
             End If
 
             comm.CommandText = "SELECT Count(*) FROM sys.objects WHERE object_id = OBJECT_ID('GetStatistic_by_Date_and_Res1') AND type = 'P'"
             If CBool(comm.ExecuteScalar()) = False Then
-                Return
+                GoTo CloseConnection
             End If
 
             comm.CommandText = "SELECT Count(*) FROM sys.objects WHERE object_id = OBJECT_ID('GetTimes') AND type = 'P'"
             If CBool(comm.ExecuteScalar()) = False Then
-                Return
+                GoTo CloseConnection
             End If
 
         ElseIf _Modul = enuModul.garnovexAbsence Then
             comm.CommandText = "SELECT Count(*) FROM sys.objects WHERE object_id = OBJECT_ID('garnovexAbsence_Data') AND type = 'U'"
             If CBool(comm.ExecuteScalar()) = False Then
-                Return
+                GoTo CloseConnection
             End If
         End If
 
         _TablesAndProceduresAvailabilityIsOK = True
+
+CloseConnection:
+        conn.Dispose()
 
     End Sub
 
@@ -265,6 +268,8 @@ Public Class clsSqlServerTester
             ' Errors go to HandleExeption and are not rethrown. Callers learn the outcome only by
             ' running StartCheck again.
             Call modHelperFunctions.HandleExeption(ex)
+        Finally
+            conn.Close()
         End Try
 
     End Sub
@@ -315,6 +320,8 @@ Public Class clsSqlServerTester
 
         Catch ex As Exception
             Call modHelperFunctions.HandleExeption(ex)
+        Finally
+            conn.Close()
         End Try
 
     End Sub

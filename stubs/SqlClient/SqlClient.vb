@@ -60,6 +60,10 @@ Namespace Global.System.Data.SqlClient
             _inner = Nothing
         End Sub
 
+        Public Sub Dispose()
+            Close()
+        End Sub
+
         ''' <summary>The database file of a name (compared without case, as SQL Server does), or Nothing.</summary>
         Private Function DatabaseFile(ByVal name As String) As String
             For Each f As String In Directory.GetFiles(_folder, "*.db")
