@@ -103,19 +103,19 @@ Public Class frmAbsence_AbsenceDesignAndConfig
     Private Sub btnPickTextColor_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnPickTextColor.Click
         ' One dialog serves all three colour buttons, so it opens with whichever colour was picked
         ' last.
-        Me.objPickColor.ShowDialog()
+        If Me.objPickColor.ShowDialog() <> DialogResult.OK Then Exit Sub
         _text = Me.objPickColor.Color
         Me.lblVorschauText.ForeColor = _text
     End Sub
 
     Private Sub btnPickBackColor_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnPickBackColor.Click
-        Me.objPickColor.ShowDialog()
+        If Me.objPickColor.ShowDialog() <> DialogResult.OK Then Exit Sub
         _back = Me.objPickColor.Color
         Me.panVorschau.Refresh()
     End Sub
 
     Private Sub btnPickBorderColor_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnPickBorderColor.Click
-        Me.objPickColor.ShowDialog()
+        If Me.objPickColor.ShowDialog() <> DialogResult.OK Then Exit Sub
         _border = Me.objPickColor.Color
         Me.panVorschau.Refresh()
     End Sub
