@@ -227,6 +227,7 @@ Public Class frmAbsence_Config
             modSettings.SqlServerConnectionString = txtConnectionString.Text
             Dim objSqlServer_Config As New frmSqlServer_Config(clsSqlServerTester.enuModul.garnovexAbsence)
             objSqlServer_Config.ShowDialog()
+            objSqlServer_Config.Dispose()
 
             txtConnectionString.Text = modSettings.SqlServerConnectionString
 
@@ -282,7 +283,11 @@ Public Class frmAbsence_Config
             ' so this length test is what skips a cancelled dialog.
             If objOpenFileDialog2.FileName.ToString.Length > 0 Then
                 txtKindsOfAbsenceFile.Text = objOpenFileDialog2.FileName
-                KindsOfAbsenceFile = objOpenFileDialog2.FileName
+                If chkUseGarnovexWorkflowFile.Checked Then
+                    KindsOfApplicationFile = objOpenFileDialog2.FileName
+                Else
+                    KindsOfAbsenceFile = objOpenFileDialog2.FileName
+                End If
             End If
 
         Catch ex As Exception
