@@ -33,7 +33,7 @@ Public Class frmAbsence_NewAbsence
     End Sub
     Private Sub btnSpeichern_Click(sender As System.Object, e As System.EventArgs) Handles btnSpeichern.Click
 
-        If cboMitarbeiter.Text.Trim.Length = 0 Then
+        If cboMitarbeiter.Text.Trim.Length = 0 OrElse cboMitarbeiter.SelectedItem Is Nothing Then
             MessageBox.Show(objLang.garnovexAbsence.TXT0066, strMessagesBoxCaption, MessageBoxButtons.OK, MessageBoxIcon.Information)
             Exit Sub
         End If
@@ -52,7 +52,7 @@ Public Class frmAbsence_NewAbsence
         End If
 
         If chkTimeAvailable.Checked Then
-            If dtmVon.DateTime.DayOfYear <> dtmBis.DateTime.DayOfYear Then
+            If dtmVon.DateTime.Date <> dtmBis.DateTime.Date Then
                 MessageBox.Show(objLang.garnovexAbsence.TXT0064, strMessagesBoxCaption, MessageBoxButtons.OK, MessageBoxIcon.Information)
                 Exit Sub
             End If
