@@ -89,7 +89,7 @@ Public Class frmApptAction
         Dim objRDORecipients As Global.Redemption.RDORecipients
         Dim objRDORecipient As Global.Redemption.RDORecipient
         Dim objRDOFolder As Global.Redemption.RDOFolder
-        Dim objRDOSession As Global.Redemption.RDOSession
+        Dim objRDOSession As Global.Redemption.RDOSession = Nothing
         Try
             If cboKalender.Text = objLang.garnovexWorkflow.TXT0094 Then
                 ' Kalender auf lokalem Outlook-Account
@@ -116,6 +116,9 @@ Public Class frmApptAction
 
                 objRDORecipients = objRDOSession.AddressBook.ShowAddressBook(, objLang.garnovexWorkflow.TXT0100, True)
                 '"Bitte das Postfach bzw. den Benutzer wählen, für den die Kalenderdaten ermittelt werden sollen: "
+                If objRDORecipients Is Nothing OrElse objRDORecipients.Count = 0 Then
+                    Exit Sub
+                End If
                 objRDORecipient = objRDORecipients.Item(1)
 
                 If Not objRDORecipient Is Nothing Then
@@ -126,7 +129,6 @@ Public Class frmApptAction
                     _CalEntryID = objRDOFolder.EntryID
                     _CalStoreID = objRDOFolder.StoreID
                 End If
-                objRDOSession.Logoff()
             ElseIf cboKalender.Text = "MS-SQL Server" Then
                 ' The same marker goes into all three fields, so the SQL target can be recognised
                 ' from any of them.
@@ -150,6 +152,9 @@ Public Class frmApptAction
             objApp = Nothing
             objOutlookFolder = Nothing
             ' Cleanup Redemption
+            If objRDOSession IsNot Nothing AndAlso objRDOSession.LoggedOn Then
+                objRDOSession.Logoff()
+            End If
             objRDOSession = Nothing
             objRDORecipients = Nothing
             objRDORecipient = Nothing

@@ -30,6 +30,8 @@ namespace Redemption
 
         public void Logoff() { session = null; }
 
+        public bool LoggedOn { get { return session != null; } }
+
         public RDOAddressBook AddressBook { get { return new RDOAddressBook(Session); } }
 
         public RDOAddressEntry CurrentUser { get { return RDOAddressEntry.Of(Session.CurrentUser); } }
