@@ -28,6 +28,7 @@ Public Class frmDateSelector
             Calendar.DateTime = Date.Today
 
             Dim sch As New DevExpress.XtraScheduler.SchedulerControl
+            AddHandler Me.Disposed, Sub(s As Object, args As System.EventArgs) sch.Dispose()
 
             _clsHol = New clsHoliday
             _clsHol.FillHolidays(sch)
