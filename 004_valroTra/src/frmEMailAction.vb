@@ -36,7 +36,7 @@ Public Class frmEMailAction
         ' set, the box shows "Name (EMail)".
         If TypeOf (_RecipName) Is String AndAlso _RecipName.Trim.Length > 0 AndAlso TypeOf (_RecipEMail) Is String AndAlso _RecipEMail.Trim.Length > 0 Then
             txtEmpfänger.Text = _RecipName & " (" & _RecipEMail.Trim & ")"
-        ElseIf _RecipName Is String.Empty AndAlso TypeOf (_RecipEMail) Is String AndAlso _RecipEMail.Trim.Length > 0 Then
+        ElseIf String.IsNullOrEmpty(_RecipName) AndAlso TypeOf (_RecipEMail) Is String AndAlso _RecipEMail.Trim.Length > 0 Then
             txtEmpfänger.Text = _RecipEMail.Trim
         End If
 
@@ -149,16 +149,14 @@ Public Class frmEMailAction
         Try
             returnVal = modHelperFunctions.GetRecipientsFromAddressBook(objLang.garnovexWorkflow.TXT0102, objLang.garnovexWorkflow.TXT0103, Nothing, Nothing, True) 'Empfänger / Bitte wählen Sie einen oder mehrere Empfänger aus.
             ' Only the first chosen recipient is used. An empty or missing list throws here, and
-            ' the Catch clears both values.
+            ' the Catch keeps the values already set.
             aEmpfänger = returnVal.Item(0)
             _RecipEMail = aEmpfänger.EMail
             _RecipName = aEmpfänger.Nachname & ", " & aEmpfänger.Vorname
-        Catch ex As Exception
-            _RecipEMail = Nothing
-            _RecipName = Nothing
-        Finally
-            ' Finally runs after a failure too, so the box then shows the cleared values.
             txtEmpfänger.Text = _RecipName & " (" & _RecipEMail & ")"
+        Catch ex As Exception
+            ' Nothing was chosen, so the recipient and the box stay as they were.
+        Finally
             aEmpfänger = Nothing
             returnVal = Nothing
         End Try
