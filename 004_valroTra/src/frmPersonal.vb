@@ -330,7 +330,7 @@ Public Class frmPersonal
 
     Private Sub btnTeamAdd_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnTeamAdd.Click
 
-        Dim objfrmTeamName As frmTeamName
+        Dim objfrmTeamName As frmTeamName = Nothing
         Dim strTeam As String
 
         Try
@@ -361,13 +361,17 @@ Public Class frmPersonal
 
             HandleExeption(ex)
 
+        Finally
+
+            If objfrmTeamName IsNot Nothing Then objfrmTeamName.Dispose()
+
         End Try
 
     End Sub
 
     Private Sub btnTeamEdit_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnTeamEdit.Click
 
-        Dim objfrmTeamName As frmTeamName
+        Dim objfrmTeamName As frmTeamName = Nothing
         Dim strOldTeam As String
         Dim strNewTeam As String
 
@@ -404,6 +408,10 @@ Public Class frmPersonal
         Catch ex As Exception
 
             HandleExeption(ex)
+
+        Finally
+
+            If objfrmTeamName IsNot Nothing Then objfrmTeamName.Dispose()
 
         End Try
 
