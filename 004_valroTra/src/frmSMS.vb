@@ -273,7 +273,7 @@ Public Class frmSMS
             ' number cell is Nothing. Every filled row is checked again, including numbers already
             ' converted.
             For i = 0 To grdEmpfänger.Rows.Count - 2
-                strNumber = CreateIntNumberFormat(grdEmpfänger.Rows.Item(i).Cells(0).Value.ToString)
+                strNumber = CreateIntNumberFormat(Convert.ToString(grdEmpfänger.Rows.Item(i).Cells(0).Value))
                 If strNumber Is Nothing Then
                     grdEmpfänger.Rows.Item(i).Cells(2).Value = ImageList_16x16.Images.Item(2)
                     grdEmpfänger.Rows.Item(i).Cells(3).Value = False   'ungültig
@@ -315,7 +315,7 @@ Public Class frmSMS
         ' Only the first "00" is replaced, so "0049171" becomes "+49171".
         If strNumber.StartsWith("00") Then strNumber = Replace(strNumber, "00", "+", 1, 1)
         If strNumber.StartsWith("0") Then strNumber = Replace(strNumber, "0", DiallingCode, 1, 1)
-        If Mid(strNumber, DiallingCode.Length + 1, 1) = "0" Then strNumber = Replace(strNumber, "0", "", 1, 1)
+        If strNumber.StartsWith(DiallingCode) AndAlso Mid(strNumber, DiallingCode.Length + 1, 1) = "0" Then strNumber = strNumber.Remove(DiallingCode.Length, 1)
         If Not strNumber.StartsWith("+") Then strNumber = "+" & strNumber
 
         ' Nothing marks the number as invalid, and the caller then shows the cross image and
