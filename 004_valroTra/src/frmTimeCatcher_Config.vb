@@ -215,8 +215,9 @@ Public Class frmTimeCatcher_Config
             ' changes here even if the form is later closed without pressing save.
             SqlServerConnectionString = txtConnectionString.Text
 
-            Dim Settings As New frmSqlServer_Config(clsSqlServerTester.enuModul.garnovexTimeCatcher)
-            Settings.ShowDialog()
+            Using Settings As New frmSqlServer_Config(clsSqlServerTester.enuModul.garnovexTimeCatcher)
+                Settings.ShowDialog()
+            End Using
 
             txtConnectionString.Text = SqlServerConnectionString
 
