@@ -152,12 +152,13 @@ Public Class frmWorkflowAntrag
 
         Dim Pen As New Pen(Color.FromArgb(128, 128, 255), 1)
         e.Graphics.DrawLine(Pen, 10, 350, panEingabe.Width - 11, 350)
+        Pen.Dispose()
 
     End Sub
 
     ''' <summary>
     ''' The remark box is only replaced if the dialog changed CommenttextTemplate, and
-    ''' objWrkFlData.Bemerkung follows on the box's next LostFocus. The list is refilled so edited
+    ''' objWrkFlData.Bemerkung is updated with it. The list is refilled so edited
     ''' request types appear.
     ''' </summary>
     Private Sub btnKonfiguration_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnKonfiguration.Click
@@ -165,9 +166,11 @@ Public Class frmWorkflowAntrag
         Dim frmConfig As New frmWorkflowAntrag_Config
         Dim OldCommentTextTemplate As String = CommenttextTemplate
         frmConfig.ShowDialog(Me)
+        frmConfig.Dispose()
         frmConfig = Nothing
         If OldCommentTextTemplate <> CommenttextTemplate Then
             txtBemerkung.Text = CommenttextTemplate
+            objWrkFlData.Bemerkung = txtBemerkung.Text
         End If
         FillKindsOfApplicationList(cboAntragsart)
 
@@ -545,6 +548,7 @@ Public Class frmWorkflowAntrag
         Catch ex As Exception
             HandleExeption(ex)
         Finally
+            If objDateSelector IsNot Nothing Then objDateSelector.Dispose()
             objDateSelector = Nothing
             SetTextTemplate()
             ShowData()
