@@ -141,13 +141,21 @@ Public Class frmWorkflowAntrag_Config
     Private Sub btnSpeichern_Click(sender As Object, e As EventArgs) Handles btnSpeichern.Click
         'Alle Werte aus Dialog holen und in settings.ini schreiben
         '---------------------------------------------------------
+        Dim days As Integer
+        Try
+            days = CInt(txtRememberAfterXDays.Text)
+        Catch ex As Exception
+            HandleExeption(ex)
+            txtRememberAfterXDays.Focus()
+            Exit Sub
+        End Try
         CreateAppointmentInPrivateCalendar = chkCreateAppointmentInPrivateCalendar.Checked
         ' When the calendar option is off, the CheckedChanged handler has already cleared both
         ' dependent boxes, so they are saved as False.
         ChangeAppointmentStateToBusy = chkChangeAppointmentStateToBusy.Checked
         modSettings.RemoveAppointmentFromPrivateCalendar = chkRemoveAppointmentFromPrivateCalendar.Checked
         MarkApplicationEMailAsImportant = chkMarkApplicationEmailAsImportant.Checked
-        RememberAfterXDays = CInt(txtRememberAfterXDays.Text)
+        RememberAfterXDays = days
         KindsOfApplicationFile = txtKindsOfApplicationFile.Text
 
         HolidayListFile = txtHolidayFile.Text
