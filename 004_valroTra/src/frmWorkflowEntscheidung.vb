@@ -3,6 +3,7 @@ Public Class frmWorkflowEntscheidung
     Private objLang As clsLanguages = CType(ObroVik.MSO.OBDELIXAddinModule.CurrentInstance, OutlookAddIn).objLang
     Private objWrkFlData As clsWorkflow
     Private objNextDecider As clsWorkflow.clsEmpfänger = Nothing
+    Private objAppendedDecider As clsWorkflow.clsEmpfänger = Nothing
 
     Private blnHandleChangeCheckState As Boolean = True
     Private blnEnableButton As Boolean = True
@@ -26,9 +27,8 @@ Public Class frmWorkflowEntscheidung
         ' weiterer Entscheider
         chkWeitererEntscheider.Checked = modSettings.LastNextDecider
         ' This runs after Checked is set, because setting Checked raises CheckedChanged, which
-        ' clears objNextDecider. Only Nothing skips it, so an empty saved name still creates a
-        ' recipient.
-        If modSettings.LastNextDeciderName IsNot Nothing Then
+        ' clears objNextDecider. A missing or empty saved name skips it.
+        If Not String.IsNullOrEmpty(modSettings.LastNextDeciderName) Then
             objNextDecider = New clsWorkflow.clsEmpfänger(modSettings.LastNextDeciderName, modSettings.LastNextDeciderEMail)
             txtNächsterEntscheider.Text = objNextDecider.Name & " (" & objNextDecider.EMail & ")"
         End If
@@ -124,6 +124,7 @@ Public Class frmWorkflowEntscheidung
         pen = New Pen(Color.FromArgb(128, 128, 255), 1)
         ' The line at y 340 sets off the next-decider section, which starts at y 354.
         e.Graphics.DrawLine(pen, 10, 340, panEingabe.Width - 11, 340)
+        pen.Dispose()
 
     End Sub
 
@@ -152,7 +153,7 @@ Public Class frmWorkflowEntscheidung
 
             Else
 
-                chkWeitererEntscheider.Enabled = True
+                chkWeitererEntscheider.Enabled = modSettings.AllowEditNextDecider
 
             End If
 
@@ -229,6 +230,11 @@ Public Class frmWorkflowEntscheidung
 
             ' Objekt "clsWorkflow" bestücken
 
+            If objAppendedDecider IsNot Nothing Then
+                objWrkFlData.Empfänger.Remove(objAppendedDecider)
+                objAppendedDecider = Nothing
+            End If
+
             integer_count = objWrkFlData.Empfänger.Count - 1
 
             ' The last recipient entry is the slot for the current decider. It must be filled
@@ -247,6 +253,7 @@ Public Class frmWorkflowEntscheidung
 
                     objNextDecider.Erinnerung = modSettings.RememberAfterXDays
                     objWrkFlData.Empfänger.Add(objNextDecider)
+                    objAppendedDecider = objNextDecider
 
                 End If
             End If
