@@ -88,6 +88,7 @@ Public Class frmWorkflowErgebnis
     ' Linien im Panel zeichnen
     e.Graphics.DrawLine(pen, 10, 50, Me.panEingabe.Width - 11, 50)
     e.Graphics.DrawLine(pen, 10, 340, Me.panEingabe.Width - 11, 340)
+    pen.Dispose()
   End Sub
 
 End Class
