@@ -171,7 +171,11 @@ Module modHelperFunctions
         Dim rk As RegistryKey
 
         rk = Registry.ClassesRoot.OpenSubKey("CLSID\\{54A79D25-79CD-4338-894A-F38E5DF02D82}\\InprocServer32")
-        strAssemblyFile = rk.GetValue("CodeBase").ToString
+        Try
+            strAssemblyFile = rk.GetValue("CodeBase").ToString
+        Finally
+            rk.Close()
+        End Try
 
         strAssemblyFile = strAssemblyFile.Replace("file:///", "")
         strAssemblyFile = strAssemblyFile.Replace("/", "\")
@@ -332,6 +336,7 @@ Module modHelperFunctions
         Catch ex As Exception
             HandleExeption(ex)
         Finally
+            If Not myStream Is Nothing Then myStream.Close()
             myStream = Nothing
         End Try
 
@@ -367,6 +372,7 @@ Module modHelperFunctions
         Catch ex As Exception
             HandleExeption(ex)
         Finally
+            If Not myStream Is Nothing Then myStream.Close()
             myStream = Nothing
         End Try
 
@@ -2019,7 +2025,9 @@ Module modHelperFunctions
 
         path.CloseFigure()
 
-        graphicobject.FillPath(New System.Drawing.SolidBrush(backcolor), path)
+        Using brush As New System.Drawing.SolidBrush(backcolor)
+            graphicobject.FillPath(brush, path)
+        End Using
         path.Dispose()
 
     End Sub
@@ -2068,7 +2076,9 @@ Module modHelperFunctions
 
         path.CloseFigure()
 
-        graphicobject.FillPath(New System.Drawing.SolidBrush(backcolor), path)
+        Using brush As New System.Drawing.SolidBrush(backcolor)
+            graphicobject.FillPath(brush, path)
+        End Using
         path.Dispose()
 
     End Sub
@@ -2112,6 +2122,7 @@ Module modHelperFunctions
         Catch ex As Exception
             HandleExeption(ex)
         Finally
+            If Not sr Is Nothing Then sr.Close()
             sr = Nothing
         End Try
 
@@ -2369,7 +2380,11 @@ Module modHelperFunctions
 
             sr = New System.IO.StreamReader(strPath)
 
-            Return sr.ReadToEnd
+            Try
+                Return sr.ReadToEnd
+            Finally
+                sr.Close()
+            End Try
 
         Catch ex As Exception
             HandleExeption(ex)
@@ -2389,7 +2404,11 @@ Module modHelperFunctions
 
             sr = New System.IO.StreamReader(strPath)
 
-            Return sr.ReadToEnd
+            Try
+                Return sr.ReadToEnd
+            Finally
+                sr.Close()
+            End Try
 
         Catch ex As Exception
             HandleExeption(ex)
