@@ -127,6 +127,7 @@ Public Class ucAbsenceCalendar
         Catch ex As Exception
             HandleExeption(ex)
         Finally
+            If brushTextForeColor IsNot Nothing Then brushTextForeColor.Dispose()
         End Try
     End Sub
 
@@ -196,6 +197,8 @@ Public Class ucAbsenceCalendar
             End If
         Catch ex As Exception
             HandleExeption(ex)
+        Finally
+            If f IsNot Nothing Then f.Dispose()
         End Try
     End Sub
 
@@ -207,6 +210,7 @@ Public Class ucAbsenceCalendar
     Private Sub mnuConfig_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuConfig.Click
         Dim f As New frmAbsence_Config
         f.ShowDialog()
+        f.Dispose()
         _isconfigurated = True
     End Sub
 
@@ -422,6 +426,7 @@ Public Class ucAbsenceCalendar
             _absence = New clsAbsenceDesignAndConfig
             ' A fresh storage and fresh tables on each refresh discard all appointments loaded
             ' earlier, matching the reset of the load span.
+            Dim oldStorage As SchedulerStorage = _storage
             _storage = New SchedulerStorage
 
             _storage_res = CreateResourceTable()
@@ -429,6 +434,7 @@ Public Class ucAbsenceCalendar
 
             ctrlTimelineView.TimelineView.ResourcesPerPage = OnStartViewPersons
             ctrlTimelineView.Storage = _storage
+            If oldStorage IsNot Nothing Then oldStorage.Dispose()
             ctrlTimelineView.Storage.Resources.DataSource = _storage_res
             ctrlTimelineView.Storage.Appointments.DataSource = _storage_apt
 

@@ -13,7 +13,7 @@ namespace DevExpress.XtraScheduler
     public enum FieldValueType { String, Integer }
 
     /// <summary>The appointments and the resources of a scheduler; Changed is raised when their data change.</summary>
-    public class SchedulerStorage
+    public class SchedulerStorage : Component
     {
         internal event EventHandler Changed;
 
