@@ -33,8 +33,7 @@ Public Class ucTimeCatcherStatistic
             ' (2)", because i is incremented before it is used.
             While System.IO.File.Exists(strFullFileName)
                 i += 1
-                strFile = strFile & " (" & i & ")"
-                strFullFileName = System.IO.Path.Combine(strFilename, strFile) & "." & strExt
+                strFullFileName = System.IO.Path.Combine(strFilename, strFile & " (" & i & ")") & "." & strExt
             End While
 
             Select Case item.Text.ToLower
@@ -314,6 +313,7 @@ Public Class ucTimeCatcherStatistic
         Try
             If myCurrentReportName = "DefaultReport" Then
                 MessageBox.Show(myParent.Lang.garnovexTimeCatcher.TXT0012, strMessagesBoxCaption, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                Exit Sub
             End If
 
             Dim strFilepath As String = StatisticReportLayoutPath
