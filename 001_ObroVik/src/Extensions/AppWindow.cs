@@ -459,19 +459,20 @@ namespace ObroVik.Extensions
                                 // msgSetNewProc is not answered with 77, both pointers are
                                 // restored and 0 is returned.
                                 Marshal.WriteIntPtr(lParam, this.NewWindowProcPointer);
+								IntPtr myLatest = Marshal.AllocHGlobal(IntPtr.Size);
 								try 
 								{
-									IntPtr myLatest = Marshal.AllocHGlobal(IntPtr.Size);
 									Marshal.WriteIntPtr(myLatest, this.NewWindowProcPointer);
                                     IntPtr result = WindowsAPI.SendMessage(hwnd, (int)SubclassMessages.msgSetNewProc, myLatest, wParam);
 									if((int)result != ResultTrue)
 										throw new Exception("SendMessage(WM_ADXSETNEWPROC)");
-									// If SendMessage throws, the catch block runs and this buffer
-									// is not freed.
+									// If SendMessage throws, the catch block runs and frees this
+									// buffer instead.
 									Marshal.FreeHGlobal(myLatest); 
 								}
 								catch 
 								{
+									Marshal.FreeHGlobal(myLatest);
 									Marshal.WriteIntPtr(wParam, OldWndProc);
 									Marshal.WriteIntPtr(lParam, WndProc);
 									return 0;
@@ -507,23 +508,23 @@ namespace ObroVik.Extensions
 						}
 						else if (uMsg == (int)SubclassMessages.msgDelProc) 
 						{
-							// Reads only 32 bits, so the comparison holds only where pointers are
-							// 4 bytes wide.
-							int MyDeletedProc = Marshal.ReadInt32(wParam);
-							if((int)this.OldWindowProc == MyDeletedProc) 
+							// Reads the full pointer width, so the comparison holds for any
+							// pointer size.
+							IntPtr MyDeletedProc = Marshal.ReadIntPtr(wParam);
+							if(this.OldWindowProc == MyDeletedProc) 
 							{
-								int MyNewProc = Marshal.ReadInt32(lParam);
-								this.OldWindowProc = (IntPtr)MyNewProc;
+								IntPtr MyNewProc = Marshal.ReadIntPtr(lParam);
+								this.OldWindowProc = MyNewProc;
 								return ResultTrue;
 							}
 						}
 						else if (uMsg == (int)SubclassMessages.msgSetNewProc) 
 						{
-							int MyOldProc = Marshal.ReadInt32(wParam);
-							if((int)this.OldWindowProc == MyOldProc) 
+							IntPtr MyOldProc = Marshal.ReadIntPtr(wParam);
+							if(this.OldWindowProc == MyOldProc) 
 							{
-								int MyNewProc = Marshal.ReadInt32(lParam);
-								this.OldWindowProc = (IntPtr)MyNewProc;
+								IntPtr MyNewProc = Marshal.ReadIntPtr(lParam);
+								this.OldWindowProc = MyNewProc;
 								return ResultTrue;
 							}
                         }
