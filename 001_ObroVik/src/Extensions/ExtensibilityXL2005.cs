@@ -145,6 +145,10 @@ namespace ObroVik.Extensions {
 					win_pos.y = 0;
 					win_pos.cx = 1024;
 					win_pos.cy = 768;
+					ClipRect.Left = win_pos.x;
+					ClipRect.Top = win_pos.y;
+					ClipRect.Right = win_pos.cx + win_pos.x;
+					ClipRect.Bottom = win_pos.cy + win_pos.y;
 				}
 				else {
 					win_pos = ObdelixMarshal.PtrToWINDOWPOS(ptr);
