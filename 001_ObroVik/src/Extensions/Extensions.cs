@@ -143,11 +143,12 @@ namespace ObroVik.Extensions
 									{
 										apArray[i].ItemType		= ap.ItemType;
 										apArray[i].Layout		= ap.Layout;
+										ObdelixMarshal.SaveToExistsPtr(apArray[i], new IntPtr(ap.List.ToInt64() + (long)i * Marshal.SizeOf(typeof(ObdelixFormParam))));
 										break;
 									}
 							}
-						// The whole record is written back to the same pointer; the edited copies
-						// in apArray are not saved by this call.
+						// The whole record is written back to the same pointer; the edited list
+						// entry was saved to its own slot above.
 						ObdelixMarshal.SaveToExistsPtr(ap, ptr);
 					}
 					
