@@ -320,9 +320,11 @@ namespace ObroVik.Extensions
 			int OldRectH = fOldRect.Bottom - fOldRect.Top;
 
 			// Reuses the bitmap while the size is unchanged and always repaints it; a new size
-			// allocates a new bitmap without disposing the old one.
+			// disposes the old bitmap and allocates a new one.
 			if ((CurrentRectW != OldRectW || CurrentRectH != OldRectH))
 			{
+				if (fBitmap != null)
+					fBitmap.Dispose();
 				fBitmap = new Bitmap(CurrentRectW, CurrentRectH);
 			}
 			
