@@ -50,11 +50,7 @@ namespace ObroVik.Extensions
                 // CreateSubKey creates any missing keys, so reading the theme can write empty keys
                 // under HKCU. When the "Theme" value is absent the result is 0.
                 key = Microsoft.Win32.Registry.CurrentUser
-                                  .CreateSubKey("Software")
-                                  .CreateSubKey("Microsoft")
-                                  .CreateSubKey("Office")
-                                  .CreateSubKey("12.0")
-                                  .CreateSubKey("Common");
+                                  .CreateSubKey(@"Software\Microsoft\Office\12.0\Common");
                 if (key != null)
                 {
                     // The cast throws when "Theme" is stored as a string or other non-DWORD type.
