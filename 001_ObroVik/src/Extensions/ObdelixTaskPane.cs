@@ -145,12 +145,19 @@ namespace ObroVik.Extensions
 		/// </summary>
 		public void Dispose()
 		{
-			if (fDotsButton != null) fDotsButton.Dispose();
-			if (fBackButton != null) fBackButton.Dispose();
-			if (fNextButton != null) fNextButton.Dispose();
-			if (fCloseButton != null) fCloseButton.Dispose();
-			if (fMenuButton != null) fMenuButton.Dispose();
 			base.Dispose();
+		}
+		protected override void Dispose(bool disposing)
+		{
+			if (disposing)
+			{
+				if (fDotsButton != null) fDotsButton.Dispose();
+				if (fBackButton != null) fBackButton.Dispose();
+				if (fNextButton != null) fNextButton.Dispose();
+				if (fCloseButton != null) fCloseButton.Dispose();
+				if (fMenuButton != null) fMenuButton.Dispose();
+			}
+			base.Dispose(disposing);
 		}
 		/// <summary>
 		/// The simple mode draws a raised frame on left, top and right only; the themed mode grows
@@ -519,8 +526,12 @@ namespace ObroVik.Extensions
 						fontMessage = new Font(Font, Font.Style | FontStyle.Bold);
 						rMessage = new Rectangle(l2, rPane.Top + (rPane.Height - fontMessage.Height) / 2, l3-l2, fontMessage.Height);
 						sbMessage = new SolidBrush(Color.Black);
-						grBitmap.DrawString(localTaskCaption, fontMessage, sbMessage, rMessage, new StringFormat(StringFormatFlags.LineLimit));
+						using (StringFormat sfMessage = new StringFormat(StringFormatFlags.LineLimit))
+						{
+							grBitmap.DrawString(localTaskCaption, fontMessage, sbMessage, rMessage, sfMessage);
+						}
 						sbMessage.Dispose();
+						fontMessage.Dispose();
 					}
 				}
 
