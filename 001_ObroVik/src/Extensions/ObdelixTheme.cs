@@ -347,6 +347,7 @@ internal class ObdelixTheme : System.Windows.Forms.Control
     
 		// Resource clean-up code
 		if (fOBDELIXThemeBitmapT != null) fOBDELIXThemeBitmapT.Dispose();
+		if (fOBDELIXThemeBitmap != null) fOBDELIXThemeBitmap.Dispose();
     
 		base.Dispose();
 	}
@@ -535,7 +536,7 @@ internal class ObdelixTheme : System.Windows.Forms.Control
 				rc.Inflate(-index, -index);
 
 				ControlPaint.DrawBorder(dc,
-										rect,
+										rc,
 										BorderColor,
 										ButtonBorderStyle.Solid);
 			}
@@ -847,7 +848,7 @@ internal class ObdelixTheme : System.Windows.Forms.Control
 
 			// The colour step per row is (End - Begin) / GradientRange. For example, red 100 to
 			// 200 over a range of 50 adds 2 per row. The index counts from Rect.Top, so the colour
-			// depends on the absolute row. Only values above 255 are clamped.
+			// depends on the absolute row. Values are clamped to 0..255.
 			double d = (double) 255 / GradientRange;
 			double rd = (double)(EndColor.R - BeginColor.R) / 255;
 			double gd = (double)(EndColor.G - BeginColor.G) / 255;
@@ -856,13 +857,13 @@ internal class ObdelixTheme : System.Windows.Forms.Control
 			for (int index = Rect.Top; index <= Rect.Bottom; index++)
 			{
 				int R = BeginColor.R + (int)Math.Round(rd * d * index);
-				if (R > 255) R = 255;
+				if (R > 255) R = 255; else if (R < 0) R = 0;
 
 				int G = BeginColor.G + (int)Math.Round(gd * d * index);
-				if (G > 255) G = 255;
+				if (G > 255) G = 255; else if (G < 0) G = 0;
 
 				int B = BeginColor.B + (int)Math.Round(bd * d * index);
-				if (B > 255) B = 255;
+				if (B > 255) B = 255; else if (B < 0) B = 0;
 
 				Pen p = new Pen(Color.FromArgb(R, G, B));
 
@@ -874,7 +875,7 @@ internal class ObdelixTheme : System.Windows.Forms.Control
 				p = null;
 			}
 
-			dc.DrawImage(bmp, new Rectangle(0, 0, Rect.Width, Rect.Height));
+			dc.DrawImage(bmp, Rect);
 		}
 		catch (Exception ex)
 		{
@@ -931,7 +932,9 @@ internal class ObdelixTheme : System.Windows.Forms.Control
 			if (fPixelsPerInch == 0)
 			{
 				Log.AddWarning(this.GetType().Name + ".Get_PixelPerInch");
-				fPixelsPerInch = WindowsAPI.GetDeviceCaps(WindowsAPI.GetDC(Handle), WindowsAPI.LOGPIXELSY);
+				IntPtr hdc = WindowsAPI.GetDC(Handle);
+				fPixelsPerInch = WindowsAPI.GetDeviceCaps(hdc, WindowsAPI.LOGPIXELSY);
+				WindowsAPI.ReleaseDC(Handle, hdc);
 			}
 
 			return fPixelsPerInch;
