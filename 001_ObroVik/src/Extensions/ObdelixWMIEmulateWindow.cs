@@ -98,7 +98,8 @@ namespace ObroVik.Extensions
             }
         }
         /// <summary>
-        /// The lock is static, so every instance shares it. It is used only by ProcessWMISetPos.
+        /// The lock is static, so every instance shares it. It is used by ProcessWMISetPos and
+        /// ProcessWMISetPosClass.Work.
         /// </summary>
         private static object lockObject = new object();
 
@@ -112,6 +113,8 @@ namespace ObroVik.Extensions
             private int OffsetX;
             private int OffsetY;
             private IntPtr fControlHandle = IntPtr.Zero;
+            internal ObdelixWMIEmulateWindow Owner;
+            internal int Seq;
             
             public ProcessWMISetPosClass (IntPtr fControlHandle, WindowsAPI.WINDOWPOS WP, int OffsetX, int OffsetY)
             {
@@ -122,12 +125,19 @@ namespace ObroVik.Extensions
             }
             public void Work()
             {
-                WindowsAPI.SetWindowPosAndRestoreStyle(fControlHandle, WindowsAPI.HWND_TOP,
-                    0, 0, WP.cx - OffsetX, WP.cy - OffsetY, WindowsAPI.SWP_NOMOVE | SWP_NOREDRAW | WindowsAPI.SWP_NOACTIVATE | WindowsAPI.SWP_DRAWFRAME );
+                lock (lockObject)
+                {
+                    if (Owner != null && Seq != Thread.VolatileRead(ref Owner.fSetPosSeq))
+                        return;
+                    WindowsAPI.SetWindowPosAndRestoreStyle(fControlHandle, WindowsAPI.HWND_TOP,
+                        0, 0, WP.cx - OffsetX, WP.cy - OffsetY, WindowsAPI.SWP_NOMOVE | SWP_NOREDRAW | WindowsAPI.SWP_NOACTIVATE | WindowsAPI.SWP_DRAWFRAME );
+                }
             }
         }
 
         private IntPtr fParentControlHandle;
+
+        private int fSetPosSeq;
 
         private IntPtr fControlHandle;
 
@@ -181,11 +191,10 @@ namespace ObroVik.Extensions
                         WindowsAPI.GetClientRect(fControlHandle, out rect);
                         int SizeChangedX, SizeChangedY;
                         bool SizeFormChanged = false;
-                        // This test adds the width change and the height change. Equal and
-                        // opposite changes, such as +10 wide and -10 high, cancel out and count as
-                        // no change.
-                        SizeFormChanged = ((rect.Right - rect.Left) - (fControlRect.Right - fControlRect.Left) +
-                            ((rect.Bottom - rect.Top) - (fControlRect.Bottom - fControlRect.Top))) != 0;
+                        // This test checks the width change and the height change separately, so
+                        // a change in either one counts as a change.
+                        SizeFormChanged = ((rect.Right - rect.Left) - (fControlRect.Right - fControlRect.Left)) != 0 ||
+                            ((rect.Bottom - rect.Top) - (fControlRect.Bottom - fControlRect.Top)) != 0;
                         WindowsAPI.GetClientRect(WindowsAPI.GetParent(Handle), out parentRect);
                         SizeChangedX = ((parentRect.Right - parentRect.Left) - (fRect.Right - fRect.Left));
                         SizeChangedY = ((parentRect.Bottom - parentRect.Top) - (fRect.Bottom - fRect.Top));
@@ -222,6 +231,8 @@ namespace ObroVik.Extensions
                         // returns. The resize then runs on a new thread, so it can finish after
                         // this handler has returned.
                         ProcessWMISetPosClass proc = new ProcessWMISetPosClass(fControlHandle, WP, OffsetX, OffsetY);
+                        proc.Owner = this;
+                        proc.Seq = Interlocked.Increment(ref fSetPosSeq);
                         System.Threading.Thread procThread = new Thread(new ThreadStart(proc.Work));
                         procThread.Start();
                     }
