@@ -381,9 +381,15 @@ namespace ObroVik.XL
     {
       // Each CreateSubKey opens the key or creates it, so the whole path exists afterwards; the
       // caller owns the returned key and must close it.
-      RegistryKey rk = Registry.CurrentUser.CreateSubKey("Software").CreateSubKey("Microsoft").CreateSubKey("Office").
-                       CreateSubKey("Excel").CreateSubKey("AddIns").CreateSubKey("ADXXLForm");
-      return rk;
+      using (RegistryKey software = Registry.CurrentUser.CreateSubKey("Software"))
+      using (RegistryKey microsoft = software.CreateSubKey("Microsoft"))
+      using (RegistryKey office = microsoft.CreateSubKey("Office"))
+      using (RegistryKey excel = office.CreateSubKey("Excel"))
+      using (RegistryKey addIns = excel.CreateSubKey("AddIns"))
+      {
+        RegistryKey rk = addIns.CreateSubKey("ADXXLForm");
+        return rk;
+      }
     }
 
     /// <summary>
@@ -772,7 +778,7 @@ namespace ObroVik.XL
           {
             this.Visible = true;
           }
-          else
+          else if (ExcelTaskPanesManager != null)
           {
             ExcelTaskPanesManager.TryShow(this);
           }
