@@ -333,21 +333,35 @@ namespace ObroVik.XL
       try
       {
         key = null;
+        RegistryKey appKey = null;
         try
         {
-          // OpenSubKey returns null for a missing Excel.Application key, so the chained call
+          // OpenSubKey returns null for a missing Excel.Application key, so the next call
           // throws NullReferenceException and is logged like any other failure to open.
-          key = Registry.ClassesRoot.OpenSubKey("Excel.Application", false).OpenSubKey("CurVer", false);
+          appKey = Registry.ClassesRoot.OpenSubKey("Excel.Application", false);
+          key = appKey.OpenSubKey("CurVer", false);
         }
         catch (Exception exc)
         {
           ex = exc;
           Log.AddException("Could not open the ClassesRoot.[Excel.Application].CurrVer key" + ex.Message, ex.StackTrace);
         }
+        finally
+        {
+          if (appKey != null)
+            appKey.Close();
+        }
 
         if (key != null)
         {
-          hostVersion = Convert.ToString(key.GetValue(string.Empty));
+          try
+          {
+            hostVersion = Convert.ToString(key.GetValue(string.Empty));
+          }
+          finally
+          {
+            key.Close();
+          }
           if (hostVersion.Length > 0)
           {
             // Each exact ProgID match sets the version; a value outside the four listed leaves
@@ -361,7 +375,6 @@ namespace ObroVik.XL
             if (Globals.CompareOBDELIXStrings(hostVersion, "Excel.Application.12"))
               _excelVersion = OBDELIXExcelVersion.v2007;
           }
-          key.Close();
         }
         else
         {
@@ -676,7 +689,7 @@ namespace ObroVik.XL
         // The flag is set before FinalizeClass runs, so an exception inside teardown cannot cause
         // a second attempt.
         this.disposed = true;
-        if (!DesignMode)
+        if (disposing && !DesignMode)
         {
           this.FinalizeClass();
         }
@@ -687,7 +700,7 @@ namespace ObroVik.XL
             components.Dispose();
           }
         }
-        base.Dispose(true);
+        base.Dispose(disposing);
       }
     }
 
@@ -833,9 +846,9 @@ namespace ObroVik.XL
         }
         catch (Exception ex)
         {
-          // An exception from an Error subscriber comes back into ProcessError and raises Error
-          // again, so a subscriber that always throws recurses without end.
-          this.ProcessError(ex, this, this.GetType().Name + "." + System.Reflection.MethodBase.GetCurrentMethod().Name);
+          // An exception from an Error subscriber goes straight to the default handler and does
+          // not raise Error again.
+          OBDELIXExceptionManager.DoError(ex, this, this.GetType().Name + "." + System.Reflection.MethodBase.GetCurrentMethod().Name);
         }
       }
     }
