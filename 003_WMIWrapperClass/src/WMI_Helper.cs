@@ -95,11 +95,12 @@ namespace WMI_WrapperClass
 
                 // Any failure while connecting or enumerating is reported as 0 instances rather
                 // than thrown.
-                ManagementClass mClass = new ManagementClass(WmiClassName);
-                mc = mClass.GetInstances();
-
-                // Count on this collection enumerates the instances to count them.
-                return mc.Count;
+                using (ManagementClass mClass = new ManagementClass(WmiClassName))
+                using (mc = mClass.GetInstances())
+                {
+                    // Count on this collection enumerates the instances to count them.
+                    return mc.Count;
+                }
             }
             catch (Exception)
             {
@@ -159,27 +160,28 @@ namespace WMI_WrapperClass
 
                 SortedList<String, Object> pList = new SortedList<string, object>();
 
-                ManagementClass directoryObject = new ManagementClass(WmiClassName);
-                moc = directoryObject.GetInstances();
-
-                int mCount = 0;
-                foreach (ManagementObject manObject in moc)
+                using (ManagementClass directoryObject = new ManagementClass(WmiClassName))
+                using (moc = directoryObject.GetInstances())
                 {
-                    if (mCount == ObjectIndex)
+                    int mCount = 0;
+                    foreach (ManagementObject manObject in moc)
                     {
-                        pEnumerator = manObject.Properties.GetEnumerator();
-
-                        while (pEnumerator.MoveNext())
+                        if (mCount == ObjectIndex)
                         {
-                            pd = pEnumerator.Current;
-                            // Add throws on a duplicate name; the catch then returns null for the
-                            // whole instance.
-                            pList.Add(pd.Name, pd.Value);
+                            pEnumerator = manObject.Properties.GetEnumerator();
+
+                            while (pEnumerator.MoveNext())
+                            {
+                                pd = pEnumerator.Current;
+                                // Add throws on a duplicate name; the catch then returns null for the
+                                // whole instance.
+                                pList.Add(pd.Name, pd.Value);
+                            }
+                            // Stops after the requested instance so later instances are not read.
+                            break;
                         }
-                        // Stops after the requested instance so later instances are not read.
-                        break;
+                        mCount = mCount + 1;
                     }
-                    mCount = mCount + 1;
                 }
 
                 return pList;

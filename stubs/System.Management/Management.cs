@@ -30,8 +30,10 @@ namespace System.Management
         public ManagementException(string message) : base(message) { }
     }
 
-    public class ManagementBaseObject
+    public class ManagementBaseObject : IDisposable
     {
+        public void Dispose() { }
+
         internal readonly List<PropertyData> properties = new List<PropertyData>();
 
         public PropertyDataCollection Properties { get { return new PropertyDataCollection(properties); } }
@@ -44,8 +46,10 @@ namespace System.Management
 
     public class ManagementObject : ManagementBaseObject { }
 
-    public class ManagementObjectCollection : IEnumerable
+    public class ManagementObjectCollection : IEnumerable, IDisposable
     {
+        public void Dispose() { }
+
         private readonly IList<ManagementObject> objects;
 
         internal ManagementObjectCollection(IList<ManagementObject> objects) { this.objects = objects; }
