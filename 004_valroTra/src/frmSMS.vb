@@ -132,6 +132,7 @@ Public Class frmSMS
     Private Sub btnKonfiguration_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnKonfiguration.Click
         Dim frm As New frmSMS_Config
         frm.ShowDialog(Me)
+        frm.Dispose()
         frm = Nothing
     End Sub
 

@@ -135,6 +135,7 @@ Public Class frmWorkflowEntscheidung
         ' Einstellungen
         Dim objFrm As New frmWorkflowEntscheidung_Config
         objFrm.ShowDialog(Me)
+        objFrm.Dispose()
         objFrm = Nothing
 
         ' haben sich die Einstellung geändert?

@@ -121,6 +121,7 @@ Friend Class ucAbsenceStatistic
     Private Sub mnuConfig_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuConfig.Click
         Dim frm_conf As New frmAbsence_Config
         frm_conf.ShowDialog()
+        frm_conf.Dispose()
         ' Set even when the dialog is cancelled, so the next Refresh does a full GeneralRefresh.
         _isconfigurated = True
     End Sub

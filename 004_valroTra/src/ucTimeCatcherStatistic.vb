@@ -75,6 +75,7 @@ Public Class ucTimeCatcherStatistic
                 Call ShowTimePeriod()
                 Call LoadReport()
             End If
+            frm.Dispose()
         Catch ex As Exception
             HandleExeption(ex)
         End Try

@@ -24,6 +24,7 @@ Public Class ucTimeCatcherTimes
 
         Dim Configform As New frmTimeCatcher_Config
         Configform.ShowDialog()
+        Configform.Dispose()
 
         ' After the dialog, the adapter is replaced to follow the storage setting; any other value
         ' keeps the current adapter.
