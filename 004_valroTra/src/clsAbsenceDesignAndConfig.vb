@@ -57,8 +57,11 @@ Public Class clsAbsenceDesignAndConfig
         Try
             strDataFile = System.Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData) & "\garnovexAbsence_AbsenceDesignAndConfig.xml"
             ' The file sits at a fixed path under LocalApplicationData; any file already there is
-            ' replaced by an empty table.
-            If System.IO.File.Exists(strDataFile) Then System.IO.File.Delete(strDataFile)
+            ' kept and stored as the setting.
+            If System.IO.File.Exists(strDataFile) Then
+                AbsenceDesignAndConfigFile = strDataFile
+                Exit Sub
+            End If
 
             dsAbsence = New DataSet("Absence")
 

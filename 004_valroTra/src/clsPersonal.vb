@@ -77,7 +77,7 @@ Public Class clsPersonal
 
     ''' <summary>
     ''' Creates an empty list file in the local application data folder and stores its path in
-    ''' settings. Any existing file there is deleted first. On failure all three fields are reset to
+    ''' settings. An existing file there is kept and its path stored. On failure all three fields are reset to
     ''' Nothing, which the constructor checks.
     ''' </summary>
     Private Sub CreateNew()
@@ -85,7 +85,8 @@ Public Class clsPersonal
         Try
             strDataFile = System.Environment.GetFolderPath(System.Environment.SpecialFolder.LocalApplicationData) & "\garnovexAbsence_PersonalList.xml"
             If System.IO.File.Exists(strDataFile) Then
-                System.IO.File.Delete(strDataFile)
+                modSettings.PersonalListFile = strDataFile
+                Exit Sub
             End If
 
             Me.dsPersonal = New DataSet("Personal")

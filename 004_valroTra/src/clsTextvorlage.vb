@@ -37,6 +37,10 @@ Class clsTextvorlage
     Private Sub CreateNew()
         Try
             strDataFile = Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData) & "\garnovexWorkflowTextvorlage.xml"
+            If File.Exists(strDataFile) Then
+                modSettings.CommenttextTemplateFile = strDataFile
+                Exit Sub
+            End If
             dsTemplates = New DataSet("TemplateList")
             dtTemplates = New DataTable("CommentTextTemplate")
             dtTemplates.Columns.Add("ID", Type.GetType("System.String"))
