@@ -112,6 +112,7 @@ Public Class SMSTests
     <InlineData("+49", "+49 (0)171/1234567", "+491711234567", True)>
     <InlineData("+43", "0664\1234567", "+436641234567", True)>
     <InlineData("+49", "41 79 1234567", "+41791234567", True)>
+    <InlineData("+49", "+39 06 12345678", "+390612345678", True)>
     <InlineData("+49", "0171 123456a", "0171 123456a", False)>
     Public Sub NumbersAreNormalisedToTheInternationalFormatOrMarkedInvalid(code As String, typed As String, number As String, valid As Boolean)
         Using session As New HostFixture("14.0.0.0", Sub() Registry.CurrentUser.CreateSubKey(HostFixture.SettingsKey & "\garnovexSMS").SetValue("DiallingCode", code))

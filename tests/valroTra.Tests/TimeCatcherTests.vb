@@ -390,6 +390,10 @@ Public Class TimeCatcherTests
 
             Assert.Empty(Click(statistic.mnuDefaultReport))
             Assert.Equal(DevExpress.XtraPivotGrid.PivotArea.FilterArea, statistic.pvtGrid.Fields("Description1").Area)
+            ' The default layout is saved like any other, but deleting it is refused.
+            Assert.Empty(Click(statistic.mnuReportSave))
+            Assert.Equal(session.Addin.objLang.garnovexTimeCatcher.TXT0012, HostFixture.MessageOf(Click(statistic.mnuReportDelete).Single()))
+            Assert.True(File.Exists(Path.Combine(HostFixture.DataFolder, "garnovexTimeCatcher_StatisticReport_DefaultReport.xml")))
             Assert.Empty(Click(item))
             Assert.Equal(DevExpress.XtraPivotGrid.PivotArea.ColumnArea, statistic.pvtGrid.Fields("Description1").Area)
             Assert.Equal("Date|Mitarbeiter / employee|Projekt / project|Projekt 2 / project 2|work|Grand Total", Report(statistic)(0))
@@ -418,6 +422,8 @@ Public Class TimeCatcherTests
             ' A second export does not overwrite the first.
             Click(statistic.mnuExportCSV)
             Assert.True(File.Exists(Path.Combine(HostFixture.DataFolder, "garnovexTimeCatcher_Export (2).csv")))
+            Click(statistic.mnuExportCSV)
+            Assert.True(File.Exists(Path.Combine(HostFixture.DataFolder, "garnovexTimeCatcher_Export (3).csv")))
         End Using
     End Sub
 

@@ -266,6 +266,7 @@ Public Class WorkflowTests
                                    config.btnEMailAdd.PerformClick()
                                    SelectRow(config.grdEMails, 0)
                                    config.btnEMailEdit.PerformClick()
+                                   config.btnApptAdd.PerformClick()   ' cancelled: no action is added
                                    config.btnSpeichern.PerformClick()
                                End Sub,
                                AppointmentAction(0, 1, Nothing), Pick("Bernd Boss"),
@@ -296,6 +297,11 @@ Public Class WorkflowTests
                          ReadActions(saved, "AppointmentActionFile", "AppointmentAction").Select(Function(r) r("AppTypeID") & "|" & r("AppTypeName") & "|" & r("CalPath") & "|" & r("CalEntryID") & "|" & r("PubData") & "|" & r("Anonym")))
             Assert.Equal({"1|Urlaub|personal@firma.example||True"},
                          ReadActions(saved, "EMailActionFile", "EMailAction").Select(Function(r) r("AppTypeID") & "|" & r("AppTypeName") & "|" & r("RecipEMail") & "|" & r("RecipName") & "|" & r("PubData")))
+
+            ' Without its setting, the action file already at its place is taken again, not replaced by an empty one.
+            Setting("AppointmentActionFile", "")
+            Dim actions As New clsApptAction
+            Assert.Single(ReadActions(saved, "AppointmentActionFile", "AppointmentAction"))
         End Using
     End Sub
 
