@@ -130,7 +130,6 @@ namespace ObroVik.Extensions {
 		/// </summary>
 		internal void GetClipRect() {
 			WindowsAPI.WINDOWPOS win_pos = new WindowsAPI.WINDOWPOS();
-			win_pos = new WindowsAPI.WINDOWPOS();
 			// The reply to the message is written into this unmanaged block, which the finally
 			// block always frees.
 			nint ptr = ObdelixMarshal.NewPtr(win_pos);

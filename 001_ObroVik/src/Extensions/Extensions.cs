@@ -118,10 +118,7 @@ namespace ObroVik.Extensions
 					{
 						this.ListForm.Clear();
 						
-						ObdelixFormParam[]	paramArray = new ObdelixFormParam[count];
-						// The array allocated above is replaced by the marshalled result; only the
-						// returned array's length drives the copy loop.
-						paramArray =  ObdelixMarshal.PtrToObdelixFormParamArray(arrayPtr, count);
+						ObdelixFormParam[]	paramArray = ObdelixMarshal.PtrToObdelixFormParamArray(arrayPtr, count);
 						for (int i = 1; i <= paramArray.Length; i ++)
 							{
 								this.ListForm.Add(paramArray[i-1]);
@@ -135,8 +132,7 @@ namespace ObroVik.Extensions
 				internal void UpdateParam(IntPtr ptr)
 					{
 						ObdelixFormParam ap = ObdelixMarshal.PtrToObdelixFormParam(ptr);
-						ObdelixFormParam[] apArray = new ObdelixFormParam[ap.Count];
-                        apArray = ObdelixMarshal.PtrToObdelixFormParamArray(ap.List, ap.Count);
+						ObdelixFormParam[] apArray = ObdelixMarshal.PtrToObdelixFormParamArray(ap.List, ap.Count);
 						for (int i = 0; i < apArray.Length; i++)
 							{
 								if (apArray[i].FormHandle == ap.FormHandle)
