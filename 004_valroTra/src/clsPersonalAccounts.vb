@@ -217,14 +217,12 @@ Public Class clsPersonalAccountsData
     ''' <param name="ctrl"></param>
     ''' <remarks></remarks>
     Friend Sub TransferDataToNewCurrent(ByRef ctrl As System.Windows.Forms.DataGridView)
-        Dim tmppersonalaccountsdata As New List(Of PersonalAccountsData)
         Dim row As DataGridViewRow
         Dim personalaccount As PersonalAccountsData
 
 
         Try
 
-            tmppersonalaccountsdata = Me._personalaccountsdata
             Me._personalaccountsdata.Clear()
 
             For Each row In ctrl.Rows
@@ -240,11 +238,9 @@ Public Class clsPersonalAccountsData
             Next
             ' Writes to the data file path from settings, not to the path of the last LoadData.
             SaveData(modSettings.PersonalAccountsDataFile)
-            Me._personalaccountsdata = tmppersonalaccountsdata
         Catch ex As Exception
             HandleExeption(ex)
         Finally
-            tmppersonalaccountsdata = Nothing
             row = Nothing
             personalaccount = Nothing
         End Try
