@@ -130,7 +130,6 @@ namespace ObroVik.Extensions {
 		/// </summary>
 		internal void GetClipRect() {
 			WindowsAPI.WINDOWPOS win_pos = new WindowsAPI.WINDOWPOS();
-			win_pos = new WindowsAPI.WINDOWPOS();
 			// The reply to the message is written into this unmanaged block, which the finally
 			// block always frees.
 			nint ptr = ObdelixMarshal.NewPtr(win_pos);
@@ -145,6 +144,10 @@ namespace ObroVik.Extensions {
 					win_pos.y = 0;
 					win_pos.cx = 1024;
 					win_pos.cy = 768;
+					ClipRect.Left = win_pos.x;
+					ClipRect.Top = win_pos.y;
+					ClipRect.Right = win_pos.cx + win_pos.x;
+					ClipRect.Bottom = win_pos.cy + win_pos.y;
 				}
 				else {
 					win_pos = ObdelixMarshal.PtrToWINDOWPOS(ptr);
