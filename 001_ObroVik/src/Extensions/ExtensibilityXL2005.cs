@@ -144,20 +144,16 @@ namespace ObroVik.Extensions {
 					win_pos.y = 0;
 					win_pos.cx = 1024;
 					win_pos.cy = 768;
-					ClipRect.Left = win_pos.x;
-					ClipRect.Top = win_pos.y;
-					ClipRect.Right = win_pos.cx + win_pos.x;
-					ClipRect.Bottom = win_pos.cy + win_pos.y;
 				}
 				else {
 					win_pos = ObdelixMarshal.PtrToWINDOWPOS(ptr);
-					ClipRect.Left = win_pos.x;
-					ClipRect.Top = win_pos.y;
-					// The reply holds a position and a size, so they are turned into edges here,
-					// e.g. x=50, cx=800 gives Left 50 and Right 850.
-					ClipRect.Right = win_pos.cx + win_pos.x;
-					ClipRect.Bottom = win_pos.cy + win_pos.y;
 				}
+				ClipRect.Left = win_pos.x;
+				ClipRect.Top = win_pos.y;
+				// The reply (or the fallback) holds a position and a size, so they are turned into
+				// edges here, e.g. x=50, cx=800 gives Left 50 and Right 850.
+				ClipRect.Right = win_pos.cx + win_pos.x;
+				ClipRect.Bottom = win_pos.cy + win_pos.y;
 			}
 			finally {
 				Marshal.FreeHGlobal(ptr);
