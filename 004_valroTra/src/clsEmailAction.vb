@@ -9,7 +9,7 @@ Public Class clsEmailAction
     Dim dsActions As DataSet = Nothing
     Dim dtActions As DataTable = Nothing
     Dim strDataFile As String = Nothing
-    Dim strNewID As String = Nothing
+    Dim blnNewItem As Boolean = False
 
     Public Sub New()
         If OBDELIXAddinModule.CurrentInstance Is Nothing Then
@@ -139,9 +139,9 @@ Public Class clsEmailAction
         NewRow("RecipEMail") = String.Empty
         NewRow("RecipName") = String.Empty
         NewRow("PubData") = False
-        strNewID = strID
+        blnNewItem = True
         EditItem(strID)
-        strNewID = Nothing
+        blnNewItem = False
     End Sub
 
     Friend Sub EditItem(id As String)
@@ -175,7 +175,7 @@ Public Class clsEmailAction
                 dtActions.Rows(n).Item(3) = objFrm.RecipEMail
                 dtActions.Rows(n).Item(4) = objFrm.RecipName
                 dtActions.Rows(n).Item(5) = objFrm.PubData
-            ElseIf id = strNewID Then
+            ElseIf blnNewItem Then
                 dtActions.Rows.RemoveAt(dtActions.Rows.Count - 1)
             End If
 
