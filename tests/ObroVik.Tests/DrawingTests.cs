@@ -108,9 +108,10 @@ namespace ObroVik.Tests
                 Assert.Equal(Color.Blue.ToArgb(), bmp.GetPixel(10, 0).ToArgb());
             }
 
-            // The colour at a point runs the other way, from the end colour up; below the area it is the end colour.
+            // The colour at a point runs as painted, from the begin colour at the top; below the area it is the end colour.
             var area = new Rectangle(0, 0, 10, 100);
-            Assert.Equal(Color.FromArgb(128, 0, 127).ToArgb(), gradient.GetAverageColor(area, new Point(0, 50), Color.Red, Color.Blue).ToArgb());
+            Assert.Equal(Color.Red.ToArgb(), gradient.GetAverageColor(area, new Point(0, 0), Color.Red, Color.Blue).ToArgb());
+            Assert.Equal(Color.FromArgb(127, 0, 128).ToArgb(), gradient.GetAverageColor(area, new Point(0, 50), Color.Red, Color.Blue).ToArgb());
             Assert.Equal(Color.Blue, gradient.GetAverageColor(area, new Point(0, 100), Color.Red, Color.Blue));
         }
 

@@ -160,10 +160,10 @@ namespace ObroVik.Extensions
 			{
 				if (fGradientStyle == ObdelixGradientStyle.gtTopToBottom)
 				{
-					// Interpolates from the end colour toward the begin colour, which runs the
-					// opposite way to the colour table.
-					E = AEndColor;
-					S =ABeginColor;
+					// Interpolates from the begin colour at the top toward the end colour, as the
+					// colour table runs.
+					E = ABeginColor;
+					S =AEndColor;
 					// Scales Y into the range 0..255, for example Y 50 in height 100 gives 127.5,
 					// which rounds to 128.
 					int y = Convert.ToInt32((double) (((double) (NeedPoint.Y * 0xff)) / ((double) GradientRect.Height)));
