@@ -93,7 +93,7 @@ Public Class clsDataConnector
                     days = 0
                     If CBool(Reader("ApptAllDay")) Then
                         If CDate(Reader("ApptStart")) < startdate Then
-                            days = holiday.GetWorkDays(startdate, CDate(Reader("ApptEnd")).AddDays(-1), workdays)
+                            days = holiday.GetWorkDays(startdate, If(CDate(Reader("ApptEnd")) > enddate, enddate, CDate(Reader("ApptEnd")).AddDays(-1)), workdays)
                         ElseIf CDate(Reader("ApptEnd")) > enddate Then
                             days = holiday.GetWorkDays(CDate(Reader("ApptStart")), enddate, workdays)
                         Else
@@ -198,7 +198,7 @@ Public Class clsDataConnector
                     days = 0
                     If CBool(Reader("ApptAllDay")) Then
                         If CDate(Reader("ApptStart")) < startdate Then
-                            days = holiday.GetWorkDays(startdate, CDate(Reader("ApptEnd")).AddDays(-1), workdays)
+                            days = holiday.GetWorkDays(startdate, If(CDate(Reader("ApptEnd")) > enddate, enddate, CDate(Reader("ApptEnd")).AddDays(-1)), workdays)
                         ElseIf CDate(Reader("ApptEnd")) > enddate Then
                             days = holiday.GetWorkDays(CDate(Reader("ApptStart")), enddate, workdays)
                         Else

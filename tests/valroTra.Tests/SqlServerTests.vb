@@ -257,6 +257,27 @@ Public Class SqlServerTests
     End Sub
 
     <Fact>
+    Public Sub AllDayAbsencesAndWorkflowAppointmentsReachingOverBothEndsOfThePeriodCountOnlyItsWorkingDays()
+        Using session As New HostFixture("14.0.0.0")
+            UseDatabaseForAbsences()
+            Dim monday As New Date(2030, 8, 5)
+            Dim connector As New clsDataConnector
+            Dim absence As New clsObjects.AbsenceItemInfo With {.startdate = monday.AddDays(-7), .enddate = monday.AddDays(14), .alldayevent = True}
+            Call New clsPersonal().FillAbsenceItemInfo(absence, "1001", "Meier, Anna")
+            Call New clsAbsenceDesignAndConfig().FillAbsenceItemInfo(absence, "1", "Urlaub")
+            connector.CreateAbsenceAppointment(absence)
+            connector.CreateWorkflowAppointment(New clsWorkflow With {.AntragstellerName = "Meier, Anna", .AntragstellerPersNr = "1001", .AntragsartID = "6", .AntragsartText = "Krankheit",
+                .DatumVon = monday.AddDays(-7), .DatumBis = monday.AddDays(13), .ZeitAngegeben = False}, session.Addin.objLang, False)
+
+            ' The period is Monday to Friday of the middle week: five working days of each.
+            Dim statistic As New clsStatisticData
+            connector.LoadAbsenceAppointments(statistic, monday, monday.AddDays(4), New clsHoliday, New clsPersonalAccountsData)
+            connector.LoadWorkflowAppointments(statistic, monday, monday.AddDays(4), New clsHoliday, New clsPersonalAccountsData)
+            Assert.Equal({"-5d 0h 0m", "-5d 0h 0m"}, {statistic.GetStatisticData("Meier, Anna", "1001", "1", "Urlaub"), statistic.GetStatisticData("Meier, Anna", "1001", "6", "Krankheit")})
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub TheCheckStopsAtThePlaceholderTheUnreachableServerTheMissingDatabaseAndTheMissingTables()
         Using session As New HostFixture("14.0.0.0")
             Dim connection As String = NewServer()
