@@ -478,8 +478,9 @@ Friend Class ucAbsenceStatistic
     ''' <remarks></remarks>
     Private Sub SetCurrentVisibility()
         Try
-            ' Finalize is enabled for the current data and disabled for archives.
-            If _iscurrent Then mnuFinalize.Enabled = True Else mnuFinalize.Enabled = False
+            ' Finalize is enabled for the current data, where the permission allows it, and
+            ' disabled for archives.
+            If _iscurrent Then mnuFinalize.Enabled = AllowFinalizeStatistic Else mnuFinalize.Enabled = False
             ' An end before the start is moved up to the start: start 15.03. with end 10.03. gives
             ' end 15.03. The picker's MinValue then blocks earlier ends.
             If _enddate < _startdate Then dtmEndDateSelector.DateTime = _startdate : _enddate = _startdate

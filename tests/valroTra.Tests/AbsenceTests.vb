@@ -273,6 +273,12 @@ Public Class AbsenceTests
             Answer(Sub() EditCell(statistic, 0, 4, "+7d"))
             Assert.False(File.Exists(archive))
             Assert.Equal("+7d 0h 0m", clsPersonalAccountsData.LoadData(PersonalAccountsDataFile).PersonalAccountsData.Single(Function(a) a.PersName = Meier).RemainingHoliday)
+
+            ' Without the right to close periods, the current period cannot be closed either.
+            AllowFinalizeStatistic = False
+            statistic.lbxAccounts.SelectedIndex = 0
+            Assert.Empty(Answer(Sub() HostFixture.Raise(statistic.lbxAccounts, "OnClick", EventArgs.Empty)).Select(AddressOf HostFixture.TextOf))
+            Assert.False(statistic.mnuFinalize.Enabled)
         End Using
     End Sub
 
