@@ -379,17 +379,10 @@ namespace ObroVik.XL
 
     internal override RegistryKey ObdelixRegistryKey()
     {
-      // Each CreateSubKey opens the key or creates it, so the whole path exists afterwards; the
-      // caller owns the returned key and must close it.
-      using (RegistryKey software = Registry.CurrentUser.CreateSubKey("Software"))
-      using (RegistryKey microsoft = software.CreateSubKey("Microsoft"))
-      using (RegistryKey office = microsoft.CreateSubKey("Office"))
-      using (RegistryKey excel = office.CreateSubKey("Excel"))
-      using (RegistryKey addIns = excel.CreateSubKey("AddIns"))
-      {
-        RegistryKey rk = addIns.CreateSubKey("ADXXLForm");
-        return rk;
-      }
+      // CreateSubKey opens the key or creates it with every missing key on the path, so the
+      // whole path exists afterwards; the caller owns the returned key and must close it.
+      RegistryKey rk = Registry.CurrentUser.CreateSubKey(@"Software\Microsoft\Office\Excel\AddIns\ADXXLForm");
+      return rk;
     }
 
     /// <summary>
